@@ -1,6 +1,8 @@
 Imports System.Reflection
 Imports System.Threading
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Starts the program as its user does (My.MyApplication, whose main form is the default instance
 ''' My.Forms.Form1) on a thread of its own, and runs each step of a test on that thread. The modal
