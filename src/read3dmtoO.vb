@@ -101,13 +101,13 @@ Module read3dmtoO
                 Rot_Base_Point.y = 0
                 Rot_Base_Point.z = 0
 
-                ' Only the copy has its second texture direction reversed and is rotated. The
-                ' listed indices, positions and texture values come from it, while the counts and
-                ' the texture check come from the unchanged mesh.
-                Dim showlay As New OnMesh(msh)
-                showlay.ReverseTextureCoordinates(1)
-                showlay.Rotate(Rot_Angle, Rot_Axis, Rot_Base_Point)
                 If Not msh Is Nothing Then
+                    ' Only the copy has its second texture direction reversed and is rotated. The
+                    ' listed indices, positions and texture values come from it, while the counts
+                    ' and the texture check come from the unchanged mesh.
+                    Dim showlay As New OnMesh(msh)
+                    showlay.ReverseTextureCoordinates(1)
+                    showlay.Rotate(Rot_Angle, Rot_Axis, Rot_Base_Point)
                     Dim vc As Integer = msh.VertexCount
                     Dim v As Integer = msh.TriangleCount
                     Dim f As Integer = msh.FaceCount
