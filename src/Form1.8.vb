@@ -81,6 +81,18 @@ Partial Public Class Form1
         End If
     End Sub
 
+    Private Sub BntExp3dm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BntExp3dm.Click
+        If Chk1.SelectedIndex > -1 Then
+            If SvFDial4.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                Dim part As Integer = Ps_Txb04.Text
+                Dim namepart As String = Chk1.SelectedItem
+                writeOto3dm.write3dm(SvFDial4.FileName, namepart, part)
+            End If
+        Else
+            MsgBox("No part selected")
+        End If
+    End Sub
+
     Private Sub Bnt_impRw3Part_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bnt_impRw3Part.Click
         If OFDial4.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim OToImp As String = OFDial4.FileName

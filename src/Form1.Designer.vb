@@ -906,7 +906,6 @@ Partial Class Form1
         '
         'BntExp3dm
         '
-        Me.BntExp3dm.Enabled = False
         Me.BntExp3dm.Location = New System.Drawing.Point(300, 451)
         Me.BntExp3dm.Name = "BntExp3dm"
         Me.BntExp3dm.Size = New System.Drawing.Size(157, 23)
@@ -964,7 +963,6 @@ Partial Class Form1
         '
         'BntImp3dm
         '
-        Me.BntImp3dm.Enabled = False
         Me.BntImp3dm.Location = New System.Drawing.Point(300, 422)
         Me.BntImp3dm.Name = "BntImp3dm"
         Me.BntImp3dm.Size = New System.Drawing.Size(157, 23)
