@@ -29,7 +29,7 @@ Public Class StartTests
     Public Sub ReadMeAsksForAlireBesideTheProgram()
         ' Mono's shell cannot open a document (Process.Start of a .txt fails inside Mono itself),
         ' so this checks the file the program asks for: Alire.txt beside the program.
-        Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(GetType(Form1).Assembly.Location), "Alire.txt")))
+        Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "Alire.txt")))
         Ui.Run(Sub() Ui.Click(Ui.Form.ReadMeToolStripMenuItem))
     End Sub
 End Class
