@@ -3,13 +3,13 @@ Module ImportationOPart
     ''' <summary>
     ''' Splices new vertex and index data for part numeroPart into a copy of lePath, then patches
     ''' offsets and sizes in the big-endian tables. lePath is only read; the result is left in
-    ''' temp0.rtmp. The Documents\SW12 folder must hold verticestemp.rtmp and indicestemp.rtmp.
+    ''' temp0.rtmp. The Documents\SW12 folder must hold Verticestemp.rtmp and Indicestemp.rtmp.
     ''' </summary>
     Public Sub ImportOtoRxb(ByVal numeroPart As Integer, ByVal vertexLength As Integer, ByVal indLength As Integer, ByVal lePath As String, ByVal vertexOf As Integer, ByVal indOf As Integer, ByRef indRef As Integer)
         ' VMoffset is the end of the old vertex block. Example: vertexOf 4096 and vertexLength 256
         ' give 4352, and a 384-byte new block makes VMlen 128.
         Dim VMoffset As Integer = (vertexOf + vertexLength)
-        Dim vftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\verticestemp.rtmp"
+        Dim vftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Verticestemp.rtmp"
         Dim vfinfo As New IO.FileInfo(vftemp)
         Dim vtlen As Integer = vfinfo.Length
         Dim VMlen As Integer = (vtlen - vertexLength)
@@ -18,7 +18,7 @@ Module ImportationOPart
         Dim vfr As New BinaryReader(vfs)
         Dim vfw As New BinaryWriter(vfs)
         Dim fvfinfo As New IO.FileInfo(lePath)
-        Dim txvftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\verticestemp.rtmp"
+        Dim txvftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Verticestemp.rtmp"
         Dim txvfs As New FileStream(txvftemp, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim txvfr As New BinaryReader(txvfs)
         Dim txvfw As New BinaryWriter(txvfs)
@@ -117,7 +117,7 @@ Module ImportationOPart
         Dim viOffset As Integer = (indOf + indLength)
 
 
-        Dim iftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\indicestemp.rtmp"
+        Dim iftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Indicestemp.rtmp"
         Dim ifinfo As New IO.FileInfo(iftemp)
 
         Dim ilen As Integer = ifinfo.Length
@@ -143,7 +143,7 @@ Module ImportationOPart
         Next i
 
 
-        Dim biftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\indicestemp.rtmp"
+        Dim biftemp As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Indicestemp.rtmp"
         Dim bifs As New FileStream(biftemp, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim bifr As New BinaryReader(bifs)
         Dim bifw As New BinaryWriter(bifs)
