@@ -6,8 +6,9 @@ Imports System.Threading
 ''' <summary>
 ''' Starts the program as its user does (My.MyApplication, whose main form is the default instance
 ''' My.Forms.Form1) on a thread of its own, and runs each step of a test on that thread. The modal
-''' dialogs that a step opens are answered by a timer: a file dialog takes the next name of Files
-''' (none left: cancelled), a message box is noted in Messages and answered with Answer.
+''' dialogs that a step opens are answered by a timer, the topmost one at a time: a file dialog
+''' takes the next name of Files (none left: cancelled), a message box is noted in Messages and
+''' answered with Answer.
 ''' </summary>
 Public Module Ui
     Public Form As Form1
@@ -52,13 +53,12 @@ Public Module Ui
     End Sub
 
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        For Each f As Windows.Forms.Form In Application.OpenForms.Cast(Of Windows.Forms.Form)().ToArray()
-            If Not f.Modal OrElse Not f.Visible Then Continue For
+        For Each f As Windows.Forms.Form In Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(o) o.Modal AndAlso o.Visible).Reverse().Take(1).ToArray()
             Dim owner = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
             If owner IsNot Nothing AndAlso TypeOf owner.GetValue(f) Is FileDialog Then
                 If Files.Count > 0 Then
                     f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox)).Text = Files.Dequeue()
-                    f.AcceptButton.PerformClick()
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.AcceptButton.PerformClick))
                 Else
                     f.DialogResult = DialogResult.Cancel
                 End If
