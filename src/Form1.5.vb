@@ -530,19 +530,14 @@ Partial Public Class Form1
 
     Private Function CalculPointF(ByVal m_Pf As PointF, ByVal p As Bitmap, ByVal h As Integer, ByVal w As Integer, ByVal t1 As Single) As PointF
 
-        Dim mG As Graphics = Me.CreateGraphics()
-        mG.TranslateTransform(w, h)
-        ' ScaleTransform is prepended to the translation, so a world point (x, y) lands at (w - x,
-        ' h - y) on the panel. For m_Pf = (200, 100), t1 = 2, w = 300 and h = 150, the scaled
-        ' point is (4, -2), which maps to (296, 152).
-        mG.ScaleTransform(-1, -1)
+        ' A world point (x, y) lands at (w - x, h - y) on the panel. For m_Pf = (200, 100), t1 = 2,
+        ' w = 300 and h = 150, the scaled point is (4, -2), which maps to (296, 152).
         Dim Tpointf(1) As PointF
         ' Model units are divided by 100 and then multiplied by the zoom. Y is negated here before
         ' the -1 scale is applied.
         Tpointf(0).X = m_Pf.X / 100 * t1
         Tpointf(0).Y = m_Pf.Y * -1 / 100 * t1
-        mG.TransformPoints(Drawing2D.CoordinateSpace.World, Drawing2D.CoordinateSpace.Device, Tpointf)
-        Dim pointf As PointF = New PointF(Tpointf(0).X, Tpointf(0).Y)
+        Dim pointf As PointF = New PointF(w - Tpointf(0).X, h - Tpointf(0).Y)
         Return pointf
     End Function
 

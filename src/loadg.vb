@@ -20,12 +20,13 @@ Public Class loadg
 
     ''' <summary>
     ''' Same triangles, drawn from the projected points of the part view, so moved points show
-    ''' where they now are.
+    ''' where they now are, and the points themselves as markers to select.
     ''' </summary>
     Public Sub load_gMove(ByVal t1 As Single, ByVal offsetIndices As Integer, ByVal pt As List(Of PointF), ByVal p As String, ByVal bmp As Bitmap, ByVal h As Integer, ByVal w As Integer)
         Dim tabIndice As New IndiceReader
         tabIndice.InitTab(p, offsetIndices)
         DrawTriangles(tabIndice.ind01, tabIndice.ind02, tabIndice.ind03, pt, bmp, h, w, t1)
+        DrawMarkers(pt, bmp, h, w, t1, Brushes.Blue)
     End Sub
 
     ''' <summary>
