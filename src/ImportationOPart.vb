@@ -27,7 +27,7 @@ Module ImportationOPart
         Dim tiw As New BinaryWriter(ti)
         ' A VB array declared with upper bound n holds n + 1 bytes, so the last element stays zero
         ' and is written too. The Seek(-1, End) before each following write steps back over that
-        ' byte.
+        ' byte; the last array written to a file stops before it.
         Dim vbev(vertexOf) As Byte
         vfs.Seek(0, SeekOrigin.Begin)
         Dim oneByte As Byte
@@ -90,7 +90,7 @@ Module ImportationOPart
         Next d
         Try
             ti.Seek(-1, SeekOrigin.End)
-            For dt = 0 To vbeva.Length - 1
+            For dt = 0 To vbeva.Length - 2
                 tiw.Write(vbeva(dt))
             Next dt
 
@@ -176,7 +176,7 @@ Module ImportationOPart
                 Rtw.Write(bevb(mo))
             Next mo
             Rt.Seek(-1, SeekOrigin.End)
-            For mi = 0 To evaa.Length - 1
+            For mi = 0 To evaa.Length - 2
                 Rtw.Write(evaa(mi))
             Next mi
 

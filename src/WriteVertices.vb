@@ -175,8 +175,8 @@ Module WriteVertices
         bwIndices.Write(Ate1)
 
 
-        ' Each pass writes two triangles, items Index1 and Index1 + 1, so the index lists need an
-        ' even count. With an odd count the last pass reads past the end. The bound uses Ind01
+        ' Each pass writes two triangles, items Index1 and Index1 + 1; with an odd count the last
+        ' pass writes its one triangle and stops. The bound uses Ind01
         ' while the items come from TransO_Ind01, so both must be the same length. CShort fails on
         ' values outside -32768..32767, which limits a mesh written here to 32768 addressable
         ' vertices.
@@ -191,6 +191,7 @@ Module WriteVertices
 
             d = BitConverter.GetBytes(CShort(TransO_Ind03.Item(Index1)))
             ReverseBytes(d)
+            If Index1 + 1 = Ind01.Count Then bwIndices.Write(b) : bwIndices.Write(c) : bwIndices.Write(d) : Exit For
 
             '2nd ligne
             e = BitConverter.GetBytes(CShort(TransO_Ind01.Item(Index1 + 1)))
