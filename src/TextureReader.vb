@@ -924,7 +924,7 @@ Module TextureReader
         'Mise a jour dans la fenetre
 
         TBox2 = BoxWidth
-        ' TBox1 is not assigned in this decoder, so it keeps the value the previous texture left.
+        TBox1 = Pixelsize
         TBox3 = Box2
         TBox4 = Box3
         TBox7 = Box7
@@ -1609,7 +1609,7 @@ Module TextureReader
 
     ''' <summary>
     ''' Bloc1 and Bloc2 are the widened endpoints of one channel. 00 and 01 return them, 10 weights
-    ''' Bloc2 twice and 11 weights Bloc1 twice. With 200 and 50, 10 gives 100 and 11 gives 150. Any
+    ''' Bloc1 twice and 11 weights Bloc2 twice. With 200 and 50, 10 gives 150 and 11 gives 100. Any
     ''' other string returns 0. Dividing by 3 never leaves exactly .5, so CInt simply rounds to the
     ''' nearest value.
     ''' </summary>
@@ -1618,8 +1618,8 @@ Module TextureReader
         Dim r As Integer
         If Inc = "00" Then r = Bloc1
         If Inc = "01" Then r = Bloc2
-        If Inc = "10" Then r = CInt((Bloc1 + Bloc2 * 2) / 3)
-        If Inc = "11" Then r = CInt((Bloc1 * 2 + Bloc2) / 3)
+        If Inc = "10" Then r = CInt((Bloc1 * 2 + Bloc2) / 3)
+        If Inc = "11" Then r = CInt((Bloc1 + Bloc2 * 2) / 3)
 
         Return r
     End Function

@@ -453,7 +453,7 @@ Module lireDxt5
         End Try
 
         POffset = (OffsetTexture + TextureLength)
-        Dim Myarray2(CInt(file2.Length - POffset)) As Byte
+        Dim Myarray2(CInt(file2.Length - POffset) - 1) As Byte
         str.Seek(POffset, SeekOrigin.Begin)
         For p = 0 To CInt(file2.Length - POffset) - 1
             Dim readByte02 As Byte = BinRead0.ReadByte()
