@@ -2365,7 +2365,6 @@ Partial Class Form1
         '
         'bnt_lum
         '
-        Me.bnt_lum.Enabled = False
         Me.bnt_lum.Location = New System.Drawing.Point(176, 316)
         Me.bnt_lum.Name = "bnt_lum"
         Me.bnt_lum.Size = New System.Drawing.Size(35, 23)

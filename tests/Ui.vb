@@ -5,9 +5,10 @@ Imports System.Threading
 
 ''' <summary>
 ''' Starts the program as its user does (My.MyApplication, whose main form is the default instance
-''' My.Forms.Form1) on a thread of its own, and runs each step of a test on that thread. The modal
-''' dialogs that a step opens are answered by a timer: a file dialog takes the next name of Files
-''' (none left: cancelled), a message box is noted in Messages and answered with Answer.
+''' My.Forms.Form1) on a thread of its own, again once that window is closed, and runs each step
+''' of a test on that thread. The modal dialogs that a step opens are answered by a timer: a file
+''' dialog takes the next name of Files (none left: cancelled), a message box is noted in Messages
+''' and answered with Answer.
 ''' </summary>
 Public Module Ui
     Public Form As Form1
@@ -17,7 +18,7 @@ Public Module Ui
     Public ReadOnly Work As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "3dm-tests")).FullName
 
     Private Sub Start()
-        If Form IsNot Nothing Then Return
+        If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Return
         Dim t As New Thread(Sub() Call New My.MyApplication().Run(New String() {}))
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
