@@ -66,9 +66,9 @@ Partial Public Class Form1
 
 
     Private Sub Bnt_Savepart_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bnt_Savepart.Click
-        If TSSLabel16.Text = "" Then MsgBox("No part selected") : Exit Sub
         If SFDial1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ' Text boxes convert implicitly to Integer; a selected part fills them with numbers.
+            ' Text boxes convert implicitly to Integer; empty or non-numeric text throws, and this
+            ' handler has no Try block.
             Dim part As Integer = Ps_Txb04.Text
             Dim sizef As Integer = Ps_Txb06.Text
             Dim sizev As Integer = Ps_Txb07.Text
@@ -82,14 +82,12 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Bnt_impRw3Part_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bnt_impRw3Part.Click
-        If TSSLabel16.Text = "" Then MsgBox("No part selected") : Exit Sub
         If OFDial4.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim OToImp As String = OFDial4.FileName
             Dim indice As Integer = Ps_Txb05.Text
             ' indice holds Ps_Txb05 only for WriteTrx. It is overwritten below before the import,
             ' so WriteTrx must run first.
             SavePart.WriteTrx(OToImp, indice)
-            If New FileInfo(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Verticestemp.rtmp").Length = 0 Then Exit Sub
             Dim partnum As Integer = Ps_Txb04.Text
             Dim sizef As Integer = Ps_Txb06.Text
             Dim sizev As Integer = Ps_Txb07.Text
@@ -110,7 +108,6 @@ Partial Public Class Form1
     ''' and writer share one stream, so they share its position.
     ''' </summary>
     Private Sub bnt_lum_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bnt_lum.Click
-        If TSSLabel16.Text = "" Then MsgBox("No part selected") : Exit Sub
 
         Dim img_stream As New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim r_img As New BinaryReader(img_stream)
