@@ -15,7 +15,7 @@ Public Module Ui
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Files As New Queue(Of String)
     Public Answer As DialogResult = DialogResult.Yes
-    Public ReadOnly Work As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "3dm-tests")).FullName
+    Public ReadOnly Work As String = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "inputs")).FullName
 
     Private Sub Start()
         If Form IsNot Nothing AndAlso Not Form.IsDisposed Then Return
