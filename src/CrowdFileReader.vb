@@ -437,8 +437,8 @@ Module CrowdFileReader
             writer.Write(crowd_SeatHA(i))
             writer.Write(crowd_06(i))
             writer.Write(crowd_07(i))
-            writer.Write(crowd_lum01(i))
             writer.Write(crowd_lum02(i))
+            writer.Write(crowd_lum01(i))
             writer.Write(crowd_lum03(i))
         Next
         ' One extra zero word follows the last record, so the file is 8 + 42 * n + 2 bytes, which

@@ -10,10 +10,10 @@ Module GlaresReader
     Public my_GlareTrue As Boolean = False
     Public my_GlarePart As New List(Of String)
     ''' <summary>
-    ''' Sets my_GlareTrue when any particleEffect element has child nodes. Nothing in this module
-    ''' sets it back to False, so a later file without glares leaves it True.
+    ''' Sets my_GlareTrue when any particleEffect element has child nodes.
     ''' </summary>
     Public Sub InitTabGlare(ByVal Adress As String)
+        my_GlareTrue = False
 
         Dim mylist As XmlNodeList
         Dim xmlDoc As XmlDocument = New XmlDocument
@@ -146,22 +146,16 @@ Module GlaresReader
                             Dim b As Integer = mt5.Index
                             Dim c As Integer = mt5.Length
                             Dim xstr6 As String = ReForm(list(indption))
-                            Dim cc As String = m.ToString()
                             Dim p As Integer = m.Index
-                            Dim leng As Integer = m.Length
-                            ' b is relative to the tag text, so the brace group is replaced inside
-                            ' a copy of the tag before the tag goes back into nbk3.
-                            cc = m.ToString().Remove(b, c)
-                            cc = cc.ToString().Insert(b, xstr6)
-                            Dim Leng__1 As Integer = cc.Length
-                            ' Match positions refer to the unedited string, and dec holds the
-                            ' total length change from earlier replacements. Example: if a
-                            ' 40-character tag is rewritten to 46 characters, dec becomes 6, so
-                            ' the next tag at original index 100 is edited at 106.
-                            nbk3 = nbk3.Remove(p + dec, leng)
-                            nbk3 = nbk3.Insert(p + dec, cc)
+                            ' b is relative to the tag text and p to nbk3. Match positions refer
+                            ' to the unedited string, and dec holds the total length change from
+                            ' earlier replacements, in this tag or before it. Example: if a group
+                            ' of 10 characters is rewritten as 16, dec becomes 6, so a group at
+                            ' original index 100 is edited at 106.
+                            nbk3 = nbk3.Remove(p + b + dec, c)
+                            nbk3 = nbk3.Insert(p + b + dec, xstr6)
 
-                            Dim cd7 As Integer = Leng__1 - leng
+                            Dim cd7 As Integer = xstr6.Length - c
                             dec = dec + cd7
                             indption += 1
                         Next

@@ -8,13 +8,14 @@ Imports System.Threading
 ''' My.Forms.Form1) on a thread of its own, again once that window is closed, and runs each step
 ''' of a test on that thread. The modal dialogs that a step opens are answered by a timer, the
 ''' topmost one at a time: a file dialog takes the next name of Files (none left: cancelled), a
-''' message box is noted in Messages and answered with Answer.
+''' colour dialog takes Colour, a message box is noted in Messages and answered with Answer.
 ''' </summary>
 Public Module Ui
     Public Form As Form1
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Files As New Queue(Of String)
     Public Answer As DialogResult = DialogResult.Yes
+    Public Colour As Color = Color.Black
     Public ReadOnly Work As String = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "inputs")).FullName
 
     Private Sub Start()
@@ -62,6 +63,9 @@ Public Module Ui
                 Else
                     f.DialogResult = DialogResult.Cancel
                 End If
+            ElseIf owner IsNot Nothing AndAlso TypeOf owner.GetValue(f) Is ColorDialog Then
+                CType(owner.GetValue(f), ColorDialog).Color = Colour
+                f.DialogResult = DialogResult.OK
             Else
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = Answer
