@@ -534,7 +534,7 @@ Partial Public Class Form1
         ' w = 300 and h = 150, the scaled point is (4, -2), which maps to (296, 152).
         Dim Tpointf(1) As PointF
         ' Model units are divided by 100 and then multiplied by the zoom. Y is negated here before
-        ' the -1 scale is applied.
+        ' both coordinates are mirrored around (w, h).
         Tpointf(0).X = m_Pf.X / 100 * t1
         Tpointf(0).Y = m_Pf.Y * -1 / 100 * t1
         Dim pointf As PointF = New PointF(w - Tpointf(0).X, h - Tpointf(0).Y)
