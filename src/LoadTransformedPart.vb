@@ -9,7 +9,7 @@ Public Class LoadTransformedPart
         For i As Integer = 0 To TransformMesh.TransO_x.Count - 1
             pt.Add(loadg.Projection(rb1, rb2, rb3, TransformMesh.TransO_x(i) * 100, TransformMesh.TransO_y(i) * 100, TransformMesh.TransO_z(i) * 100))
         Next
-        loadg.DrawTriangles(TransformMesh.TransO_Ind01, TransformMesh.TransO_Ind02, TransformMesh.TransO_Ind03, pt, bmp, h, w, t1)
+        loadg.DrawTriangles(TransformMesh.TransO_Ind01, TransformMesh.TransO_Ind02, TransformMesh.TransO_Ind03, pt, bmp, h, w, t1, Pens.Gray)
     End Sub
 
 End Class

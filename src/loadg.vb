@@ -15,7 +15,7 @@ Public Class loadg
         For i As Integer = 0 To tabVertice.tabx.Count - 1
             pt.Add(Projection(rb1, rb2, rb3, tabVertice.tabx(i) * 100, tabVertice.taby(i) * 100, tabVertice.tabz(i) * 100))
         Next
-        DrawTriangles(tabIndice.ind01, tabIndice.ind02, tabIndice.ind03, pt, bmp, h, w, t1)
+        DrawTriangles(tabIndice.ind01, tabIndice.ind02, tabIndice.ind03, pt, bmp, h, w, t1, Pens.Gray)
     End Sub
 
     ''' <summary>
@@ -25,7 +25,7 @@ Public Class loadg
     Public Sub load_gMove(ByVal t1 As Single, ByVal offsetIndices As Integer, ByVal pt As List(Of PointF), ByVal p As String, ByVal bmp As Bitmap, ByVal h As Integer, ByVal w As Integer)
         Dim tabIndice As New IndiceReader
         tabIndice.InitTab(p, offsetIndices)
-        DrawTriangles(tabIndice.ind01, tabIndice.ind02, tabIndice.ind03, pt, bmp, h, w, t1)
+        DrawTriangles(tabIndice.ind01, tabIndice.ind02, tabIndice.ind03, pt, bmp, h, w, t1, Pens.Gray)
         DrawMarkers(pt, bmp, h, w, t1, Brushes.Blue)
     End Sub
 
@@ -55,11 +55,11 @@ Public Class loadg
         Return New PointF((pt.X / 100) * t1, (pt.Y / 100) * t1)
     End Function
 
-    Public Shared Sub DrawTriangles(ByVal ind01 As List(Of Integer), ByVal ind02 As List(Of Integer), ByVal ind03 As List(Of Integer), ByVal pt As List(Of PointF), ByVal bmp As Bitmap, ByVal h As Integer, ByVal w As Integer, ByVal t1 As Single)
+    Public Shared Sub DrawTriangles(ByVal ind01 As List(Of Integer), ByVal ind02 As List(Of Integer), ByVal ind03 As List(Of Integer), ByVal pt As List(Of PointF), ByVal bmp As Bitmap, ByVal h As Integer, ByVal w As Integer, ByVal t1 As Single, ByVal pen As Pen)
         Dim gra As Graphics = ViewGraphics(bmp, h, w)
         For i As Integer = 0 To ind01.Count - 1
             Dim pts() As PointF = {Scaled(pt(ind01(i)), t1), Scaled(pt(ind02(i)), t1), Scaled(pt(ind03(i)), t1)}
-            gra.DrawPolygon(Pens.Gray, pts)
+            gra.DrawPolygon(pen, pts)
         Next
         gra.Dispose()
     End Sub
