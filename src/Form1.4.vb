@@ -268,6 +268,15 @@ Partial Public Class Form1
             If CrowdFileReader.crowd_IsCrowdFile Then
                 TSSLabel17.Text = OpenCrowd.FileName
                 CrowdFileReader.InitTabCrowd(TSSLabel17.Text)
+                ' An open crowd view is rebuilt from the new file, so no seat of the previous
+                ' file is left to be written over it.
+                If ViewCrowdsToolStripMenuItem.CheckState = CheckState.Checked Then
+                    PointSelectedList.Clear()
+                    getVertors(3)
+                    MakePointList()
+                    PaintStaduim()
+                    Pnl1.BackgroundImage = Obitmap
+                End If
             Else
                 MessageBox.Show("It's not a crowd file!", "Bad header", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Exit Sub
@@ -286,9 +295,9 @@ Partial Public Class Form1
         ViewCrowdsToolStripMenuItem.CheckState = System.Windows.Forms.CheckState.Unchecked
         ViewCollisioGeometryToolStripMenuItem.CheckState = System.Windows.Forms.CheckState.Unchecked
         ViewLigthSpotsToolStripMenuItem.CheckState = System.Windows.Forms.CheckState.Unchecked
+        lst_bound.Items.Clear()
         PaintStaduim()
         Pnl1.BackgroundImage = Obitmap
-        lst_bound.Items.Clear()
         Tchb1.CheckState = System.Windows.Forms.CheckState.Unchecked
         Tchb2.CheckState = System.Windows.Forms.CheckState.Unchecked
     End Sub

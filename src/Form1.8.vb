@@ -98,8 +98,8 @@ Partial Public Class Form1
             Dim OToImp As String = OFDial4.FileName
             Dim indice As Integer = Ps_Txb05.Text
             ' indice holds Ps_Txb05 only for WriteTrx. It is overwritten below before the import,
-            ' so WriteTrx must run first.
-            SavePart.WriteTrx(OToImp, indice)
+            ' so WriteTrx must run first. A part of another format is not imported.
+            If Not SavePart.WriteTrx(OToImp, indice) Then Exit Sub
             Dim partnum As Integer = Ps_Txb04.Text
             Dim sizef As Integer = Ps_Txb06.Text
             Dim sizev As Integer = Ps_Txb07.Text

@@ -46,9 +46,9 @@ Module SavePart
 
     ''' <summary>
     ''' Writes to two fixed files under Documents\SW12; that folder must exist. FileMode.Create
-    ''' empties them first.
+    ''' empties them first. Returns False, after its message, when the part is of another format.
     ''' </summary>
-    Public Sub WriteTrx(ByVal lePathorig As String, ByRef format As Int32)
+    Public Function WriteTrx(ByVal lePathorig As String, ByRef format As Int32) As Boolean
 
         Dim fsorig As New FileStream(lePathorig, FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
         Dim br As New BinaryReader(fsorig)
@@ -102,7 +102,7 @@ Module SavePart
             windice.Close()
             fsind.Close()
             fs.Close()
-            Exit Sub
+            Return False
         End If
 
         br.Close()
@@ -111,7 +111,8 @@ Module SavePart
         windice.Close()
         fsind.Close()
         fs.Close()
+        Return True
 
-    End Sub
+    End Function
 
 End Module

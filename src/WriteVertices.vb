@@ -113,15 +113,26 @@ Module WriteVertices
 
             Select Case format
 
-                ' Only this case writes a record: three position floats, a 4-byte colour, then the
-                ' tu/tv pair twice. That is 8 * 4 = 32 bytes, the same value used as the stride in
-                ' the size above. Any other format writes no record.
+                ' Format 32: three position floats, a 4-byte colour, then the tu/tv pair twice.
+                ' That is 8 * 4 = 32 bytes, the same value used as the stride in the size above.
+                ' Format 28 is the same record without the colour. Any other format writes no
+                ' record.
                 Case 32
 
                     bwVertices.Write(VectorX)
                     bwVertices.Write(VectorY)
                     bwVertices.Write(VectorZ)
                     bwVertices.Write(Vertexcolorrvb)
+                    bwVertices.Write(TextureX)
+                    bwVertices.Write(TextureY)
+                    bwVertices.Write(TextureX)
+                    bwVertices.Write(TextureY)
+
+                Case 28
+
+                    bwVertices.Write(VectorX)
+                    bwVertices.Write(VectorY)
+                    bwVertices.Write(VectorZ)
                     bwVertices.Write(TextureX)
                     bwVertices.Write(TextureY)
                     bwVertices.Write(TextureX)

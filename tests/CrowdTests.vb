@@ -10,14 +10,17 @@ Public Class CrowdTests
         New Single() {2000, 6, 1000, 20, 0.22, 0.32, 0.42},
         New Single() {-1000, 7, -2000, 30, 0.23, 0.33, 0.43}}
 
-    ''' <summary>A crowd file of the three seats: 8-byte header, 42-byte records, a closing word.</summary>
-    Private Shared Function CrowdFile(ByVal name As String) As String
+    ''' <summary>
+    ''' A crowd file of the three seats, x and z moved by shift: 8-byte header, 42-byte records, a
+    ''' closing word.
+    ''' </summary>
+    Private Shared Function CrowdFile(ByVal name As String, Optional ByVal shift As Single = 0) As String
         Dim p As String = Path.Combine(Ui.Work, name)
         Using w As New BinaryWriter(File.Create(p))
             w.Write(1146573379) : w.Write(CByte(3)) : w.Write(CByte(1)) : w.Write(CUShort(Seats.Length))
             For i As Integer = 0 To Seats.Length - 1
                 w.Write(CShort(0))
-                For f As Integer = 0 To 3 : w.Write(Seats(i)(f)) : Next
+                For f As Integer = 0 To 3 : w.Write(Seats(i)(f) + If(f Mod 2 = 0, shift, 0)) : Next
                 w.Write(&H14000000 + i) : w.Write(&H1000000 * (i + 1)) : w.Write(&H2000000 * (i + 1))
                 For f As Integer = 4 To 6 : w.Write(Seats(i)(f)) : Next
             Next
@@ -97,6 +100,20 @@ Public Class CrowdTests
         For i As Integer = 0 To 2
             Assert.Equal(Seats(i)(0), BitConverter.ToSingle(Field(p, i, 2), 0))
             Assert.Equal(Seats(i)(2) + If(i < 2, 100, 0), BitConverter.ToSingle(Field(p, i, 10), 0))
+        Next
+        ' Another crowd file opened with the view on: its own seats are shown, moved and saved.
+        Dim q As String = CrowdFile("crowd-next.dat", 500)
+        Ui.Files.Enqueue(q)
+        Ui.Run(Sub()
+                   Ui.Click(Ui.Form.FileToolStripMenuItem)
+                   Ui.Click(Ui.Form.ToolStripMenuItem1)
+                   Assert.Equal(Enumerable.Repeat(Color.Orange.ToArgb(), 3), Seats.Select(Function(s) View.Drawn(s(0) + 500, s(2) + 500).ToArgb()))
+                   View.RightDrag(1500, 1500, 1500, 1500)
+                   Ui.Click(Ui.Form.Bnt_Haut)
+                   Ui.Click(Ui.Form.ToolsToolStripMenuItem)
+               End Sub)
+        For i As Integer = 0 To 2
+            Assert.Equal({Seats(i)(0) + 500, Seats(i)(2) + 500 + If(i = 0, 100, 0)}, {BitConverter.ToSingle(Field(q, i, 2), 0), BitConverter.ToSingle(Field(q, i, 10), 0)})
         Next
     End Sub
 

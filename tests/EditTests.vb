@@ -153,6 +153,13 @@ Public Class EditTests
                End Sub)
         Assert.Equal({Save}, Ui.Messages.ToArray())
         Assert.Equal({-6500, -1000, -4000, 0, 0, 1000, 1000}, Floats("group.rx3", f.At("RelData")(1) + 80, 7, True))
+        ' Another rx3 opened while the group is shown: its list is emptied before the repaint.
+        Call New Rx3File().Save(Path.Combine(Ui.Work, "group-next.rx3"))
+        Ui.Files.Enqueue(Path.Combine(Ui.Work, "group-next.rx3"))
+        Ui.Run(Sub()
+                   Ui.Click(Ui.Form.OpenRwxStaduim2012ToolStripMenuItem)
+                   Assert.Equal(0, Ui.Form.lst_bound.Items.Count)
+               End Sub)
     End Sub
 
     <Fact>
