@@ -270,13 +270,7 @@ Partial Public Class Form1
                 CrowdFileReader.InitTabCrowd(TSSLabel17.Text)
                 ' An open crowd view is rebuilt from the new file, so no seat of the previous
                 ' file is left to be written over it.
-                If ViewCrowdsToolStripMenuItem.CheckState = CheckState.Checked Then
-                    PointSelectedList.Clear()
-                    getVertors(3)
-                    MakePointList()
-                    PaintStaduim()
-                    Pnl1.BackgroundImage = Obitmap
-                End If
+                If ViewCrowdsToolStripMenuItem.CheckState = CheckState.Checked Then ViewCrowdsToolStripMenuItem_Click(ViewCrowdsToolStripMenuItem, EventArgs.Empty)
             Else
                 MessageBox.Show("It's not a crowd file!", "Bad header", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Exit Sub

@@ -117,22 +117,12 @@ Module WriteVertices
                 ' That is 8 * 4 = 32 bytes, the same value used as the stride in the size above.
                 ' Format 28 is the same record without the colour. Any other format writes no
                 ' record.
-                Case 32
+                Case 32, 28
 
                     bwVertices.Write(VectorX)
                     bwVertices.Write(VectorY)
                     bwVertices.Write(VectorZ)
-                    bwVertices.Write(Vertexcolorrvb)
-                    bwVertices.Write(TextureX)
-                    bwVertices.Write(TextureY)
-                    bwVertices.Write(TextureX)
-                    bwVertices.Write(TextureY)
-
-                Case 28
-
-                    bwVertices.Write(VectorX)
-                    bwVertices.Write(VectorY)
-                    bwVertices.Write(VectorZ)
+                    If format = 32 Then bwVertices.Write(Vertexcolorrvb)
                     bwVertices.Write(TextureX)
                     bwVertices.Write(TextureY)
                     bwVertices.Write(TextureX)
