@@ -15,7 +15,7 @@ Module BRenderReader
     ''' </summary>
     Public Sub BRenderAnalyse(ByVal Adres As String, ByVal Ofset As Integer)
         Dim itemp As Byte
-        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim oBinaryreader As New IO.BinaryReader(myFile)
         myFile.Seek(Ofset, System.IO.SeekOrigin.Begin)
         Dim typeCode, Nombre As Integer
@@ -123,7 +123,7 @@ Module BRenderReader
         MRender = MyStringBuilder.ToString
     End Sub
     Public Sub BRendertoTable(ByVal Adres As String)
-        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim oBinaryreader As New IO.BinaryReader(myFile)
         Array.Clear(M_T, 0, M_T.Length)
         ' ReDim without Preserve drops earlier rows. With no BRender blocks the array has zero

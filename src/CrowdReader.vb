@@ -79,19 +79,19 @@ Public Class CrowdReader
     End Property
 
     ''' <summary>
-    ''' Same check as the module version, but on this instance. The count is read as a signed Int16
-    ''' here, so a count above 32767 comes out negative.
+    ''' Same check as the module version, but on this instance. The count is read as a UInt16, as
+    ''' the module reads it.
     ''' </summary>
     Public Sub verifFile(ByVal Adres As String)
         'Ouverture du fichier Crowd
-        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim reader As BinaryReader = New BinaryReader(stream_MDL)
         stream_MDL.Seek(0, SeekOrigin.Begin)
         Dim crowd_01 As Integer = reader.ReadInt32
         If crowd_01 = 1146573379 Then
             my_IsCrowdFile = True
             Dim dword As Int16 = reader.ReadInt16
-            my_crowdLenght = reader.ReadInt16
+            my_crowdLenght = reader.ReadUInt16
         Else
             my_IsCrowdFile = False
         End If
@@ -102,52 +102,53 @@ Public Class CrowdReader
 
     ''' <summary>
     ''' Reads the same 42-byte little-endian records as the module. The lists are never cleared, so
-    ''' a second call on one instance appends the new seats after the old ones. A negative count
-    ''' makes the loop run zero times.
+    ''' a second call on one instance appends the new seats after the old ones.
     ''' </summary>
     Public Sub InitTabCrowd(ByVal Adres As String)
         'Ouverture du fichier Crowd
-        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim reader As BinaryReader = New BinaryReader(stream_MDL)
-        stream_MDL.Seek(4, SeekOrigin.Begin)
-        Dim dword As Int16 = reader.ReadInt16
-        my_crowdLenght = reader.ReadInt16
-        Dim my_color As Int32
-        Dim my_tu As Single
-        Dim my_tv As Single
-        Dim my_misc As Single
-        Dim my_w As Single
-        Dim my_z As Single
-        Dim my_y As Single
-        Dim my_x As Single
-        For i As Integer = 0 To my_crowdLenght - 1
-            Dim my_word As Int16 = reader.ReadInt16
-            my_x = reader.ReadSingle
-            my_y = reader.ReadSingle
-            my_z = reader.ReadSingle
-            my_w = reader.ReadSingle
-            ' Read as signed Int32, so a color with the top bit set is stored negative: bits
-            ' FF000000 give -16777216 here, but 4278190080 in InitTabCrowdBigEndian.
-            my_color = reader.ReadInt32
-            ' These two Int32 fields are read only to move past them.
-            Dim my_nb As Int32 = reader.ReadInt32
-            Dim my_nb2 As Int32 = reader.ReadInt32
-            my_tu = reader.ReadSingle
-            my_tv = reader.ReadSingle
-            my_misc = reader.ReadSingle
-            my_crowdx.Add(my_x)
-            my_crowdy.Add(my_y)
-            my_crowdz.Add(my_z)
-            my_crowdw.Add(my_w)
-            my_crowdcolor.Add(my_color)
-            my_crowdtu.Add(my_tu)
-            my_crowdtv.Add(my_tv)
-            my_misc1.Add(my_misc)
-        Next
-
-        'ne pas oublier de refermer les fichiers
-        reader.Close()
-        stream_MDL.Close()
+        Try
+            stream_MDL.Seek(4, SeekOrigin.Begin)
+            Dim dword As Int16 = reader.ReadInt16
+            my_crowdLenght = reader.ReadUInt16
+            Dim my_color As Int64
+            Dim my_tu As Single
+            Dim my_tv As Single
+            Dim my_misc As Single
+            Dim my_w As Single
+            Dim my_z As Single
+            Dim my_y As Single
+            Dim my_x As Single
+            For i As Integer = 0 To my_crowdLenght - 1
+                Dim my_word As Int16 = reader.ReadInt16
+                my_x = reader.ReadSingle
+                my_y = reader.ReadSingle
+                my_z = reader.ReadSingle
+                my_w = reader.ReadSingle
+                ' Read as UInt32, so a color with the top bit set stays positive: bits FF000000 give
+                ' 4278190080, as in InitTabCrowdBigEndian.
+                my_color = reader.ReadUInt32
+                ' These two Int32 fields are read only to move past them.
+                Dim my_nb As Int32 = reader.ReadInt32
+                Dim my_nb2 As Int32 = reader.ReadInt32
+                my_tu = reader.ReadSingle
+                my_tv = reader.ReadSingle
+                my_misc = reader.ReadSingle
+                my_crowdx.Add(my_x)
+                my_crowdy.Add(my_y)
+                my_crowdz.Add(my_z)
+                my_crowdw.Add(my_w)
+                my_crowdcolor.Add(my_color)
+                my_crowdtu.Add(my_tu)
+                my_crowdtv.Add(my_tv)
+                my_misc1.Add(my_misc)
+            Next
+        Finally
+            'ne pas oublier de refermer les fichiers
+            reader.Close()
+            stream_MDL.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -156,39 +157,42 @@ Public Class CrowdReader
     ''' </summary>
     Public Sub InitTabCrowdBigEndian(ByVal Adres As String)
         'Ouverture du fichier Crowd
-        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Dim stream_MDL As FileStream = New FileStream(Adres, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim reader As BinaryReader = New BinaryReader(stream_MDL)
-        stream_MDL.Seek(4, SeekOrigin.Begin)
-        Dim dword As Int16 = reader.ReadInt16
-        my_crowdLenght = reader.ReadInt16
-        stream_MDL.Seek(1, SeekOrigin.Current)
-        Dim my_nb2 As Int32 = ToBigEndian16(reader.ReadInt16)
-        Dim my_nb As Int32 = ToBigEndian16(reader.ReadInt16)
-        For i As Integer = 0 To my_crowdLenght - 2
-            Dim my_x As Single = convBISingle(reader.ReadInt32)
-            Dim my_y As Single = convBISingle(reader.ReadInt32)
-            Dim my_z As Single = convBISingle(reader.ReadInt32)
-            Dim my_w As Single = convBISingle(reader.ReadInt32)
-            Dim myCol As Int64 = ToBigEndian32(reader.ReadInt32)
-            ' These are not stored. crowdtu, crowdtv and misc1 get the three Singles that follow.
-            Dim my_tu As Int64 = ToBigEndian32(reader.ReadInt32)
-            Dim my_tv As Int64 = ToBigEndian32(reader.ReadInt32)
-            Dim mymisc01 As Single = convBISingle(reader.ReadInt32)
-            Dim mymisc02 As Single = convBISingle(reader.ReadInt32)
-            Dim mymisc03 As Single = convBISingle(reader.ReadInt32)
-            Dim mymisc04 As Int32 = ToBigEndian16(reader.ReadInt16)
-            my_crowdx.Add(my_x)
-            my_crowdy.Add(my_y)
-            my_crowdz.Add(my_z)
-            my_crowdw.Add(my_w)
-            my_crowdcolor.Add(myCol)
-            my_crowdtu.Add(mymisc01)
-            my_crowdtv.Add(mymisc02)
-            my_misc1.Add(mymisc03)
-        Next
-        'ne pas oublier de refermer les fichiers
-        reader.Close()
-        stream_MDL.Close()
+        Try
+            stream_MDL.Seek(4, SeekOrigin.Begin)
+            Dim dword As Int16 = reader.ReadInt16
+            my_crowdLenght = reader.ReadUInt16
+            stream_MDL.Seek(1, SeekOrigin.Current)
+            Dim my_nb2 As Int32 = ToBigEndian16(reader.ReadInt16)
+            Dim my_nb As Int32 = ToBigEndian16(reader.ReadInt16)
+            For i As Integer = 0 To my_crowdLenght - 2
+                Dim my_x As Single = convBISingle(reader.ReadInt32)
+                Dim my_y As Single = convBISingle(reader.ReadInt32)
+                Dim my_z As Single = convBISingle(reader.ReadInt32)
+                Dim my_w As Single = convBISingle(reader.ReadInt32)
+                Dim myCol As Int64 = ToBigEndian32(reader.ReadInt32)
+                ' These are not stored. crowdtu, crowdtv and misc1 get the three Singles that follow.
+                Dim my_tu As Int64 = ToBigEndian32(reader.ReadInt32)
+                Dim my_tv As Int64 = ToBigEndian32(reader.ReadInt32)
+                Dim mymisc01 As Single = convBISingle(reader.ReadInt32)
+                Dim mymisc02 As Single = convBISingle(reader.ReadInt32)
+                Dim mymisc03 As Single = convBISingle(reader.ReadInt32)
+                Dim mymisc04 As Int32 = ToBigEndian16(reader.ReadInt16)
+                my_crowdx.Add(my_x)
+                my_crowdy.Add(my_y)
+                my_crowdz.Add(my_z)
+                my_crowdw.Add(my_w)
+                my_crowdcolor.Add(myCol)
+                my_crowdtu.Add(mymisc01)
+                my_crowdtv.Add(mymisc02)
+                my_misc1.Add(mymisc03)
+            Next
+        Finally
+            'ne pas oublier de refermer les fichiers
+            reader.Close()
+            stream_MDL.Close()
+        End Try
     End Sub
 
     ''' <summary>

@@ -53,7 +53,10 @@ Partial Public Class Form1
                     BRenderReader.BRendertoTable(TSSLabel1.Text)
                 End If
             Else
-                System.Windows.Forms.MessageBox.Show("It's not a 2012 rx3 file", "Error file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.RtlReading, False)
+                ' The rejected file is not kept as the working file, so Close copies nothing over
+                ' the file first opened.
+                TSSLabel1.Text = ""
+                System.Windows.Forms.MessageBox.Show("It's not a 2012 rx3 file", "Error file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             End If
         End If
     End Sub
@@ -81,7 +84,7 @@ Partial Public Class Form1
 #Region " Routines de lecture du fichier 2012 "
     Private Sub LireRx32012(ByVal p1 As String)
         Dim binReader As BinaryReader
-        Dim fstr As FileStream = New FileStream(p1, FileMode.Open)
+        Dim fstr As FileStream = New FileStream(p1, FileMode.Open, FileAccess.Read)
         binReader = New BinaryReader(fstr)
         fstr.Seek(0, SeekOrigin.Begin)
         Dim offset As Integer = 0
@@ -121,7 +124,7 @@ Partial Public Class Form1
     Private Sub LigthsLoad()
         If Rw4Xb2Reader.BIProjecteurs.Count > 0 Then
             Dim binReader As BinaryReader
-            Dim fstr As FileStream = New FileStream(TSSLabel1.Text, FileMode.Open)
+            Dim fstr As FileStream = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.Read)
 
             binReader = New BinaryReader(fstr)
             ' There is one row per light. Column 0 holds the row position and columns 1 to 6 hold
@@ -171,6 +174,9 @@ Partial Public Class Form1
 #Region " chk1_changed"
     Private Sub Chk1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Chk1.SelectedIndexChanged
         Dim index As Integer
+        ' Clearing the list, as opening another file does, leaves no part selected: there is no
+        ' part to show, and the edits of the previous part are not written into the new file.
+        If Chk1.SelectedIndex = -1 Then Exit Sub
         ' The save prompts must run before the part fields below are overwritten. WriteModif and
         ' WritePartModif read TSSLabel9, Ps_Txb04, Ps_Txb01 and Ps_Txb05, which still hold the
         ' previous part at this point.
@@ -321,14 +327,15 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Both toggles share this handler. Unchecking the other one re-enters it, and that second pass
-    ''' finds nothing left to change. The result is that at most one Vpst toggle stays checked.
+    ''' Both toggles share this handler. The toggle just checked unchecks the other one, which
+    ''' re-enters it, and that second pass finds nothing left to change. The result is that at most
+    ''' one Vpst toggle stays checked.
     ''' </summary>
     Private Sub Bnt_Vpst_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bnt_Vpst.CheckStateChanged, Bnt_Vpst1.CheckStateChanged
-        If Bnt_Vpst.CheckState = System.Windows.Forms.CheckState.Checked Then
+        If sender Is Bnt_Vpst AndAlso Bnt_Vpst.CheckState = System.Windows.Forms.CheckState.Checked Then
             Bnt_Vpst1.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
-        If Bnt_Vpst1.CheckState = System.Windows.Forms.CheckState.Checked Then
+        If sender Is Bnt_Vpst1 AndAlso Bnt_Vpst1.CheckState = System.Windows.Forms.CheckState.Checked Then
             Bnt_Vpst.CheckState = System.Windows.Forms.CheckState.Unchecked
         End If
 
@@ -342,7 +349,9 @@ Partial Public Class Form1
     Private Sub PaintStaduim()
         ' Each repaint starts from a fresh bitmap the panel's size, so every caller reassigns
         ' Pnl1.BackgroundImage afterwards to show the new object.
-        Obitmap = New Bitmap(Pnl1.Width, Pnl1.Height, Pnl1.CreateGraphics)
+        Using panelGraphics As Graphics = Pnl1.CreateGraphics
+            Obitmap = New Bitmap(Pnl1.Width, Pnl1.Height, panelGraphics)
+        End Using
 
         ' The two Vpst toggles, then bounding-box move mode, take precedence. In those modes no
         ' overlays are drawn and the zoom and pan labels are not updated.
@@ -606,7 +615,7 @@ Partial Public Class Form1
 
     Private Function VerticeFormat(ByVal path As String, ByVal offset As Integer) As Integer
         Dim binReader As BinaryReader
-        Dim fstr As FileStream = New FileStream(path, FileMode.Open)
+        Dim fstr As FileStream = New FileStream(path, FileMode.Open, FileAccess.Read)
         binReader = New BinaryReader(fstr)
         ' The vertex format is a big-endian 32-bit value 8 bytes into the vertex block.
         fstr.Seek(offset + 8, SeekOrigin.Begin)
@@ -618,7 +627,7 @@ Partial Public Class Form1
 
     Private Function TextureFormat(ByVal pat As String, ByVal offst As Integer) As Integer
         Dim binReader As BinaryReader
-        Dim fstr As FileStream = New FileStream(pat, FileMode.Open)
+        Dim fstr As FileStream = New FileStream(pat, FileMode.Open, FileAccess.Read)
         binReader = New BinaryReader(fstr)
         ' The texture format is a big-endian 16-bit value 4 bytes into the texture record.
         fstr.Seek(offst + 4, SeekOrigin.Begin)
@@ -633,7 +642,7 @@ Partial Public Class Form1
 #Region " Fonctions "
     Private Function VerifFile2012(ByVal p1 As String) As Boolean
         Dim binReader As BinaryReader
-        Dim fstr As FileStream = New FileStream(p1, FileMode.Open)
+        Dim fstr As FileStream = New FileStream(p1, FileMode.Open, FileAccess.Read)
         binReader = New BinaryReader(fstr)
         VerifFile2012 = False
         ' Only the first four bytes are read. A file shorter than that makes ReadUInt32 throw

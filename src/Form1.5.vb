@@ -213,7 +213,7 @@ Partial Public Class Form1
             Olabel22.Text = NumbLod + 64
             Olabel23.Text = NumbLod1 + 64
             OTextBox19.Text = oFileAccess.o_SelectFSHname
-            If (TSSLabel1.Text <> "") Or (OTextBox11.Text <> "") Then
+            If (TSSLabel1.Text <> "") And (OTextBox11.Text <> "") Then
                 Dim FileNamefshRx3 As String = System.IO.Path.GetFileNameWithoutExtension(TSSLabel1.Text)
 
                 Dim Datasrbuil As New System.Text.StringBuilder
@@ -354,15 +354,17 @@ Partial Public Class Form1
             ' Right-drag starts a rubber-band selection anchored at the press point. MouseMove
             ' sizes it and MouseUp applies it.
             SelectionDragging = True
+            SelectionStart = e.Location
             SelectionRect.X = e.X
             SelectionRect.Y = e.Y
             SelectionRect.Height = 0
             SelectionRect.Width = 0
 
         End If
-        If (Control.ModifierKeys = Keys.Alt And e.Button = MouseButtons.Left) Then
-            ' Alt+left drag moves the selected points. The press position is the first anchor, and
-            ' nothing is recorded when no point is selected.
+        If e.Button = MouseButtons.Left Then
+            ' Alt+left drag moves the selected points. The press position is the first anchor,
+            ' also when Alt is held only after the press, and nothing is recorded when no point
+            ' is selected.
             If PointSelectedList.Count > 0 Then
                 MyMousePoint.Clear()
                 LePointQuiBougePas.X = e.X
@@ -375,8 +377,9 @@ Partial Public Class Form1
     Private Sub Pnl1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Pnl1.MouseMove
         If SelectionDragging Then
             Pnl1.SuspendLayout()
-            SelectionRect.Width = e.X - SelectionRect.X
-            SelectionRect.Height = e.Y - SelectionRect.Y
+            ' The rectangle spans the press point and the mouse whichever way the drag goes, so
+            ' its width and height are never negative.
+            SelectionRect = Rectangle.FromLTRB(Math.Min(SelectionStart.X, e.X), Math.Min(SelectionStart.Y, e.Y), Math.Max(SelectionStart.X, e.X), Math.Max(SelectionStart.Y, e.Y))
             Pnl1.ResumeLayout()
             Pnl1.Invalidate()
         End If
@@ -525,6 +528,7 @@ Partial Public Class Form1
         Dim semitranBuch As New SolidBrush( _
         Color.FromArgb(50, Color.Red))
         g.FillRectangle(semitranBuch, selectionRect)
+        semitranBuch.Dispose()
     End Sub
 
 
@@ -552,6 +556,7 @@ Partial Public Class Form1
         ' zoom, divide or flip, so (296, 152) with w = 300 and h = 150 gives (-4, 2).
         mG.TransformPoints(Drawing2D.CoordinateSpace.Device, Drawing2D.CoordinateSpace.World, Tpointf)
         Dim pointf As PointF = New PointF(Tpointf(0).X, Tpointf(0).Y)
+        mG.Dispose()
         Return pointf
     End Function
 
@@ -639,9 +644,10 @@ Partial Public Class Form1
                 ViewRelDataLinesToolStripMenuItem.CheckState = CheckState.Unchecked
             End If
         Else
-            ' Switching the view off empties the point list, so no point stays selectable. The
-            ' repaint below runs either way.
+            ' Switching the view off empties the point list and the selection, so no point stays
+            ' selectable or movable. The repaint below runs either way.
             PointsList.Clear()
+            PointSelectedList.Clear()
         End If
         PaintStaduim()
         Pnl1.BackgroundImage = Obitmap

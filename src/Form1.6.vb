@@ -165,10 +165,9 @@ Partial Public Class Form1
             Dim r As BinaryReader
             Select Case ToolNumber
                 Case 1
-                    ' FileStream(path, FileMode.Open) asks for read-write access with
-                    ' FileShare.Read, so a read-only file, or one another process is writing,
-                    ' throws here.
-                    fs = New FileStream(TSSLabel1.Text, FileMode.Open)
+                    ' Read access is enough here, so a read-only file, or one another process is
+                    ' writing, can be read.
+                    fs = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                     r = New BinaryReader(fs)
                     ' The seven floats start 32 bytes before the offset held in TSSLabel9.
                     fs.Seek(CInt(TSSLabel9.Text) - 32, SeekOrigin.Begin)
@@ -191,7 +190,7 @@ Partial Public Class Form1
                         Dim fs2 As FileStream
                         Dim r2 As BinaryReader
 
-                        fs2 = New FileStream(TSSLabel1.Text, FileMode.Open)
+                        fs2 = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                         r2 = New BinaryReader(fs2)
 
                         Dim X, Y, Z As Single
@@ -204,16 +203,17 @@ Partial Public Class Form1
                             ' Each entry starts with 4 bytes that are skipped before the three
                             ' floats.
                             fs2.Seek(AddressOfVector + 4, SeekOrigin.Begin)
+                            ' The key is the position in BIProjecteurs. An entry whose size is
+                            ' not 32 keeps its key with the zeros LigthsLoad gives it, so the keys
+                            ' run 0 to Count-1 as MakePointList and WriteModif expect.
+                            vert1 = "0 0 0"
                             If (NbBytes = 32) Then
                                 X = ToBigEndianSingle(r2.ReadInt32())
                                 Y = ToBigEndianSingle(r2.ReadInt32())
                                 Z = ToBigEndianSingle(r2.ReadInt32())
                                 vert1 = X.ToString() & " " & Y.ToString & " " & Z.ToString()
-                                ' The key is the position in BIProjecteurs, not a running
-                                ' count, so an entry whose size is not 32 leaves its position
-                                ' without a key.
-                                VectorsList.Add(index, vert1)
                             End If
+                            VectorsList.Add(index, vert1)
                         Next
 
                         r2.Close()
@@ -272,7 +272,7 @@ Partial Public Class Form1
                             NumberGroup = lst_bound.SelectedIndex
                             startgroupdata = CInt(BRelData.GetKey(NumberGroup))
 
-                            fs3 = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+                            fs3 = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
 
                             r3 = New BinaryReader(fs3)
                             fs3.Seek(startgroupdata, SeekOrigin.Begin)
@@ -483,7 +483,7 @@ Partial Public Class Form1
         Dim size As Integer
         Dim number_vertices As Integer
 
-        fs = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        fs = New FileStream(TSSLabel1.Text, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         g = New BinaryReader(fs)
         fs.Seek(StartReadByte, SeekOrigin.Begin)
 

@@ -134,22 +134,25 @@ Partial Public Class Form1
         Dim ColorBit As Integer
         Dim Bitnew As Integer
         img_stream.Seek(Tbege, SeekOrigin.Begin)
-        For I As Integer = 0 To NbpointBox - 1
+        Try
+            For I As Integer = 0 To NbpointBox - 1
 
-            ' Each pass reads 4 bytes, steps back 4, writes 4 and skips 28, so records are a fixed
-            ' 32 bytes apart regardless of Ps_Txb05.
-            ColorBit = r_img.ReadInt32
-            Bitnew = colorchange(ColorBit)
-            ' Steps back so the write overwrites the value just read instead of the next 4 bytes.
-            img_stream.Seek(-4, SeekOrigin.Current)
-            w_img.Write(Bitnew)
-            img_stream.Seek(28, SeekOrigin.Current)
+                ' Each pass reads 4 bytes, steps back 4, writes 4 and skips the rest of the record,
+                ' so records are Ps_Txb05 bytes apart.
+                ColorBit = r_img.ReadInt32
+                Bitnew = colorchange(ColorBit)
+                ' Steps back so the write overwrites the value just read instead of the next 4 bytes.
+                img_stream.Seek(-4, SeekOrigin.Current)
+                w_img.Write(Bitnew)
+                img_stream.Seek(CInt(Ps_Txb05.Text) - 4, SeekOrigin.Current)
 
 
-        Next
-        r_img.Close()
-        w_img.Close()
-        img_stream.Close()
+            Next
+        Finally
+            r_img.Close()
+            w_img.Close()
+            img_stream.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -413,10 +416,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button22_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button22.Click
-        ' With no item selected, Nothing converts to 0, which is then written to every selected
-        ' seat.
+        ' With no item selected, Nothing converts to 0, so no seat is changed then.
         Dim value As Single = CBox_orian.SelectedItem
-        If TSSLabel17.Text <> "" Then
+        If TSSLabel17.Text <> "" AndAlso CBox_orian.SelectedItem IsNot Nothing Then
             If Lsb_Crowd.Items.Count > 0 Then
                 Me.Cursor = Cursors.WaitCursor
                 ' Every seat key in PointSelectedList gets the same value; writeOrientation then

@@ -231,6 +231,8 @@ Partial Public Class Form1
     ''' Rectangle.Empty at (0, 0).
     ''' </summary>
     Private SelectionRect As Rectangle
+    ''' <summary>The press point of a right-drag selection, the corner SelectionRect grows from.</summary>
+    Private SelectionStart As Point
     ''' <summary>
     ''' PointF is a structure that starts at (0, 0), so an unset point cannot be told apart from the
     ''' origin.

@@ -133,7 +133,8 @@ Module GlaresReader
                 Dim ind3 As Integer = Bloc.ChildNodes.Count
                 Dim Node As XmlNode = Bloc.ChildNodes(ind)
                 Dim nbk2 As String = Node.LocalName
-                Dim nbk3 As String = Node.InnerXml
+                ' The entry's own start tag is part of the text, as ReadPartGlares reads it.
+                Dim nbk3 As String = Node.OuterXml
                 Dim indption As Integer = 0
                 Dim dec As Integer = 0
                 Dim exp As New Regex("<[^>]*>")
@@ -163,7 +164,9 @@ Module GlaresReader
                 Next
                 Dim fic As New IO.FileInfo(adress)
                 Dim path As String = fic.DirectoryName
-                Bloc.ChildNodes(ind).InnerXml = nbk3
+                Dim edited As XmlDocumentFragment = xmlDoc.CreateDocumentFragment()
+                edited.InnerXml = nbk3
+                Bloc.ReplaceChild(edited, Node)
                 ' The document is saved beside the source file and then copied over it. A failed
                 ' copy is only reported, and the edited XML stays in glares_temp.inx.
                 xmlDoc.Save(path & "\" & "glares_temp.inx")

@@ -171,111 +171,114 @@ Module PartOfile
         my_TopPoint.Clear()
         my_FrontPoint.Clear()
         my_SidePoint.Clear()
-        Dim m_stream As New FileStream(My_filename, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Dim m_stream As New FileStream(My_filename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         Dim br As New BinaryReader(m_stream)
         my_fmt = Fmt
         My_PositionDebut = VOf
-        m_stream.Seek(My_PositionDebut, SeekOrigin.Begin)
+        Try
+            m_stream.Seek(My_PositionDebut, SeekOrigin.Begin)
 
-        Select Case Fmt
-            ' 48-byte record: position 12, colour 4, normal 12, second colour 4, texture pair 8,
-            ' then two Int32 values 8. Only the position, the first colour and the texture pair
-            ' are kept.
-            Case 48
-                For i = 0 To Vnb - 1
-                    V_X = br.ReadSingle
-                    V_Y = br.ReadSingle
-                    V_Z = br.ReadSingle
-                    Dim coul As Integer = br.ReadInt32
-                    Dim n() As Single = {br.ReadSingle, br.ReadSingle, br.ReadSingle}
-                    Dim couleur_secondaire As Integer = br.ReadInt32
-                    Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
-                    Dim poids As Integer = br.ReadInt32
-                    Dim poids2 As Integer = br.ReadInt32
-                    My_tb_x.Add(V_X)
-                    My_tb_y.Add(V_Y)
-                    My_tb_z.Add(V_Z)
-                    my_color.Add(coul)
-                    my_Tb_tu.Add(coord(0))
-                    my_Tb_tv.Add(coord(1))
-                Next
-            ' 40-byte record: the same layout without the two trailing Int32 values.
-            Case 40
-                For i = 0 To Vnb - 1
-                    V_X = br.ReadSingle
-                    V_Y = br.ReadSingle
-                    V_Z = br.ReadSingle
-                    Dim coul As Integer = br.ReadInt32
-                    Dim n() As Single = {br.ReadSingle, br.ReadSingle, br.ReadSingle}
-                    Dim couleur_secondaire As Integer = br.ReadInt32
-                    Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
-                    My_tb_x.Add(V_X)
-                    My_tb_y.Add(V_Y)
-                    My_tb_z.Add(V_Z)
-                    my_color.Add(coul)
-                    my_Tb_tu.Add(coord(0))
-                    my_Tb_tv.Add(coord(1))
-                Next
-            ' Any other size: position, colour and texture pair fill the first 24 bytes, and the
-            ' seek skips the other Fmt - 24, so the stride is Fmt. A Fmt under 24 would seek back
-            ' into the record just read.
-            Case Else
-                For i = 0 To Vnb - 1
-                    V_X = br.ReadSingle
-                    V_Y = br.ReadSingle
-                    V_Z = br.ReadSingle
-                    Dim coul As Integer = br.ReadInt32
-                    Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
-                    My_tb_x.Add(V_X)
-                    My_tb_y.Add(V_Y)
-                    My_tb_z.Add(V_Z)
-                    my_color.Add(coul)
-                    my_Tb_tu.Add(coord(0))
-                    my_Tb_tv.Add(coord(1))
-                    m_stream.Seek(Fmt - 24, SeekOrigin.Current)
-                Next
-        End Select
-        m_stream.Seek(IOf, SeekOrigin.Begin)
-        ' End of the index block at two bytes per index. For example, IOf 1000 and Inb 6 give
-        ' 1012. Inb 0 reads no indices.
-        deuxieme = IOf + Inb * 2
-        ' Indices are read as a strip. Each pass reads four indices and then seeks back to the
-        ' third, so i0..i3 give triangles (i2,i1,i0) and (i1,i2,i3), and the next pass starts at
-        ' i2. Reversing the first triangle keeps all triangles wound the same way.
-        While m_stream.Position <> deuxieme
-            A1 = br.ReadInt16
-            Dim griffe_ind1 As Long = m_stream.Position
-            ' Every read moves two bytes from IOf, so the position lands exactly on the end. These
-            ' checks end a pass that runs out of indices partway.
-            If griffe_ind1 = deuxieme Then Exit While
-            B1 = br.ReadInt16
-            Dim griffe_ind2 As Long = m_stream.Position
-            If griffe_ind2 = deuxieme Then Exit While
-            C1 = br.ReadInt16
-            ' A triangle is skipped if it has a negative index, an index above Inb or a repeated
-            ' index. The strip still moves past it.
-            If A1 > -1 And B1 > -1 And C1 > -1 And A1 <= Inb And B1 <= Inb And C1 <= Inb Then
-                If A1 <> B1 And B1 <> C1 And A1 <> C1 Then
-                    my_ind01.Add(C1)
-                    my_ind02.Add(B1)
-                    my_ind03.Add(A1)
+            Select Case Fmt
+                ' 48-byte record: position 12, colour 4, normal 12, second colour 4, texture pair 8,
+                ' then two Int32 values 8. Only the position, the first colour and the texture pair
+                ' are kept.
+                Case 48
+                    For i = 0 To Vnb - 1
+                        V_X = br.ReadSingle
+                        V_Y = br.ReadSingle
+                        V_Z = br.ReadSingle
+                        Dim coul As Integer = br.ReadInt32
+                        Dim n() As Single = {br.ReadSingle, br.ReadSingle, br.ReadSingle}
+                        Dim couleur_secondaire As Integer = br.ReadInt32
+                        Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
+                        Dim poids As Integer = br.ReadInt32
+                        Dim poids2 As Integer = br.ReadInt32
+                        My_tb_x.Add(V_X)
+                        My_tb_y.Add(V_Y)
+                        My_tb_z.Add(V_Z)
+                        my_color.Add(coul)
+                        my_Tb_tu.Add(coord(0))
+                        my_Tb_tv.Add(coord(1))
+                    Next
+                ' 40-byte record: the same layout without the two trailing Int32 values.
+                Case 40
+                    For i = 0 To Vnb - 1
+                        V_X = br.ReadSingle
+                        V_Y = br.ReadSingle
+                        V_Z = br.ReadSingle
+                        Dim coul As Integer = br.ReadInt32
+                        Dim n() As Single = {br.ReadSingle, br.ReadSingle, br.ReadSingle}
+                        Dim couleur_secondaire As Integer = br.ReadInt32
+                        Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
+                        My_tb_x.Add(V_X)
+                        My_tb_y.Add(V_Y)
+                        My_tb_z.Add(V_Z)
+                        my_color.Add(coul)
+                        my_Tb_tu.Add(coord(0))
+                        my_Tb_tv.Add(coord(1))
+                    Next
+                ' Any other size: position, colour and texture pair fill the first 24 bytes, and the
+                ' seek skips the other Fmt - 24, so the stride is Fmt. A Fmt under 24 would seek back
+                ' into the record just read.
+                Case Else
+                    For i = 0 To Vnb - 1
+                        V_X = br.ReadSingle
+                        V_Y = br.ReadSingle
+                        V_Z = br.ReadSingle
+                        Dim coul As Integer = br.ReadInt32
+                        Dim coord() As Single = {br.ReadSingle, br.ReadSingle}
+                        My_tb_x.Add(V_X)
+                        My_tb_y.Add(V_Y)
+                        My_tb_z.Add(V_Z)
+                        my_color.Add(coul)
+                        my_Tb_tu.Add(coord(0))
+                        my_Tb_tv.Add(coord(1))
+                        m_stream.Seek(Fmt - 24, SeekOrigin.Current)
+                    Next
+            End Select
+            m_stream.Seek(IOf, SeekOrigin.Begin)
+            ' End of the index block at two bytes per index. For example, IOf 1000 and Inb 6 give
+            ' 1012. Inb 0 reads no indices.
+            deuxieme = IOf + Inb * 2
+            ' Indices are read as a strip. Each pass reads four indices and then seeks back to the
+            ' third, so i0..i3 give triangles (i2,i1,i0) and (i1,i2,i3), and the next pass starts at
+            ' i2. Reversing the first triangle keeps all triangles wound the same way.
+            While m_stream.Position <> deuxieme
+                A1 = br.ReadInt16
+                Dim griffe_ind1 As Long = m_stream.Position
+                ' Every read moves two bytes from IOf, so the position lands exactly on the end. These
+                ' checks end a pass that runs out of indices partway.
+                If griffe_ind1 = deuxieme Then Exit While
+                B1 = br.ReadInt16
+                Dim griffe_ind2 As Long = m_stream.Position
+                If griffe_ind2 = deuxieme Then Exit While
+                C1 = br.ReadInt16
+                ' A triangle is skipped if it has a negative index, an index past the last of the Vnb
+                ' vertices or a repeated index. The strip still moves past it.
+                If A1 > -1 And B1 > -1 And C1 > -1 And A1 < Vnb And B1 < Vnb And C1 < Vnb Then
+                    If A1 <> B1 And B1 <> C1 And A1 <> C1 Then
+                        my_ind01.Add(C1)
+                        my_ind02.Add(B1)
+                        my_ind03.Add(A1)
+                    End If
                 End If
-            End If
-            If m_stream.Position = deuxieme Then Exit While
-            D1 = br.ReadInt16
-            If D1 > -1 And D1 <= Inb Then
-                If B1 <> C1 And D1 <> B1 And C1 <> D1 Then
-                    my_ind01.Add(B1)
-                    my_ind02.Add(C1)
-                    my_ind03.Add(D1)
+                If m_stream.Position = deuxieme Then Exit While
+                D1 = br.ReadInt16
+                If D1 > -1 And B1 > -1 And C1 > -1 And D1 < Vnb And B1 < Vnb And C1 < Vnb Then
+                    If B1 <> C1 And D1 <> B1 And C1 <> D1 Then
+                        my_ind01.Add(B1)
+                        my_ind02.Add(C1)
+                        my_ind03.Add(D1)
+                    End If
                 End If
-            End If
-            ' Back to the third index of this pass, so that consecutive passes overlap by two
-            ' indices.
-            m_stream.Seek(griffe_ind2, SeekOrigin.Begin)
-        End While
-        br.Close()
-        m_stream.Close()
+                ' Back to the third index of this pass, so that consecutive passes overlap by two
+                ' indices.
+                m_stream.Seek(griffe_ind2, SeekOrigin.Begin)
+            End While
+        Finally
+            br.Close()
+            m_stream.Close()
+        End Try
         ' One texture point per vertex read, built from the stored pairs.
         For i = 0 To My_tb_tu.Count - 1
             my_TextelFArray.Add(New PointF(my_Tb_tu(i), my_Tb_Tv(i)))
@@ -284,13 +287,14 @@ Module PartOfile
 
     ''' <summary>
     ''' Overwrites only the three position floats of each record and leaves the other bytes as they
-    ''' are. Writing starts 64 bytes after VOf, and each record advances Fmt bytes: 12 written plus
-    ''' Fmt - 12 skipped. Vnb must not exceed the entries in Tb_x, Tb_y and Tb_z.
+    ''' are. Writing starts at VOf, where ReadPartOfile reads the positions, and each record
+    ''' advances Fmt bytes: 12 written plus Fmt - 12 skipped. Vnb must not exceed the entries in
+    ''' Tb_x, Tb_y and Tb_z.
     ''' </summary>
     Public Sub WritePartOfile(ByVal Adres As String, ByVal VOf As Integer, ByVal Vnb As Integer, ByVal Fmt As Integer)
         Dim m_stream As New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim bw As New BinaryWriter(m_stream)
-        m_stream.Seek(VOf + 64, SeekOrigin.Begin)
+        m_stream.Seek(VOf, SeekOrigin.Begin)
         Try
             For i = 0 To Vnb - 1
                 bw.Write(My_tb_x(i))
@@ -327,10 +331,9 @@ Module PartOfile
                         m_stream.Seek(32, SeekOrigin.Current)
                         bw.Write(my_TextelFArray(i).X)
                         bw.Write(my_TextelFArray(i).Y)
-                        ' The same pair goes into the next eight bytes as well, so each record
-                        ' advances 32 + 16 = 48 bytes.
-                        bw.Write(my_TextelFArray(i).X)
-                        bw.Write(my_TextelFArray(i).Y)
+                        ' The two Int32 values after the pair are kept, so each record advances
+                        ' 32 + 8 + 8 = 48 bytes.
+                        m_stream.Seek(8, SeekOrigin.Current)
                     Next
                 Case 40
                     For i = 0 To Vnb - 1

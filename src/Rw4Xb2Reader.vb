@@ -48,116 +48,118 @@ Module Rw4Xb2Reader
         Dim leStream As FileStream
         Dim lebr As BinaryReader
 
-        ' ReadWrite access is requested although only reads follow, so a read-only file fails to
-        ' open here.
-        leStream = New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        ' Only reads follow, so read access is enough and a read-only file can be analysed.
+        leStream = New FileStream(Adres, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         lebr = New BinaryReader(leStream)
-        leStream.Seek(0, SeekOrigin.Begin)
+        Try
+            leStream.Seek(0, SeekOrigin.Begin)
 
-        RX3b = lebr.ReadInt32
+            RX3b = lebr.ReadInt32
 
-        ' On any other signature the lists stay empty, and the other fields and both offsets keep
-        ' the values of the previous file.
-        If RX3b = 1647532114 Then ' RX3b => 1647532114  =1179735366
-            ' Read only to advance four bytes; the value is not used.
-            Dim x As Int32 = ToBigEndian32(lebr.ReadInt32) '01 00 01 00 
-            ' ToBigEndian32 returns an unsigned value in a Long. A field of 2^31 or more does not
-            ' fit the Int32 and raises an OverflowException.
-            LongueurFichierHorsBalises = ToBigEndian32(lebr.ReadInt32)
-            NombreBalises = ToBigEndian32(lebr.ReadInt32)
+            ' On any other signature the lists stay empty, and the other fields and both offsets keep
+            ' the values of the previous file.
+            If RX3b = 1647532114 Then ' RX3b => 1647532114  =1179735366
+                ' Read only to advance four bytes; the value is not used.
+                Dim x As Int32 = ToBigEndian32(lebr.ReadInt32) '01 00 01 00 
+                ' ToBigEndian32 returns an unsigned value in a Long. A field of 2^31 or more does not
+                ' fit the Int32 and raises an OverflowException.
+                LongueurFichierHorsBalises = ToBigEndian32(lebr.ReadInt32)
+                NombreBalises = ToBigEndian32(lebr.ReadInt32)
 
-            'XX XX XX XX [XX ....]
-            leStream.Seek(4, SeekOrigin.Current) 'of XX XX [....]
+                'XX XX XX XX [XX ....]
+                leStream.Seek(4, SeekOrigin.Current) 'of XX XX [....]
 
-            ' Textures offset at byte 20, twelve skipped, indices offset at 36, eight skipped, so
-            ' the table starts at byte 48.
-            OffsetTextures = ToBigEndian32(lebr.ReadInt32) 'of XX [....]
-            leStream.Seek(12, SeekOrigin.Current)
-            OffsetIndices = ToBigEndian32(lebr.ReadInt32)
-            leStream.Seek(8, SeekOrigin.Current)
+                ' Textures offset at byte 20, twelve skipped, indices offset at 36, eight skipped, so
+                ' the table starts at byte 48.
+                OffsetTextures = ToBigEndian32(lebr.ReadInt32) 'of XX [....]
+                leStream.Seek(12, SeekOrigin.Current)
+                OffsetIndices = ToBigEndian32(lebr.ReadInt32)
+                leStream.Seek(8, SeekOrigin.Current)
 
 
-            Dim Lebalb As Int32 'Lecture de la balise
-            Dim Contenu As Int32
-            Dim LgBalises As Int32
+                Dim Lebalb As Int32 'Lecture de la balise
+                Dim Contenu As Int32
+                Dim LgBalises As Int32
 
-            ' Runs NombreBalises - 2 times; with a count of 2 or less no entry is read.
-            For j As Int32 = 0 To (NombreBalises - 3) ' -3 car possibilité de 4
-                ' Each entry is 16 bytes: tag, key, value and a skipped field. The tag is compared
-                ' in file byte order.
-                Lebalb = lebr.ReadInt32
+                ' Runs NombreBalises - 2 times; with a count of 2 or less no entry is read.
+                For j As Int32 = 0 To (NombreBalises - 3) ' -3 car possibilité de 4
+                    ' Each entry is 16 bytes: tag, key, value and a skipped field. The tag is compared
+                    ' in file byte order.
+                    Lebalb = lebr.ReadInt32
 
-                Select Case Lebalb
-                    Case -631239814
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        ' The key is the first field after the tag and the value the second; a
-                        ' repeated key throws ArgumentException.
-                        BTextures.Add(LgBalises, Contenu)
+                    Select Case Lebalb
+                        Case -631239814
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            ' The key is the first field after the tag and the value the second; a
+                            ' repeated key throws ArgumentException.
+                            BTextures.Add(LgBalises, Contenu)
 
-                    Case -258768446
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BTypeString.Add(LgBalises, Contenu)
+                        Case -258768446
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BTypeString.Add(LgBalises, Contenu)
 
-                    Case -1298228404
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BDataString.Add(LgBalises, Contenu)
+                        Case -1298228404
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BDataString.Add(LgBalises, Contenu)
 
-                    Case -193439744
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BIndices.Add(LgBalises, Contenu)
+                        Case -193439744
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BIndices.Add(LgBalises, Contenu)
 
-                    Case -1585817600
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BVertices.Add(LgBalises, Contenu)
+                        Case -1585817600
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BVertices.Add(LgBalises, Contenu)
 
-                    Case -2139583020
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BIUnknown.Add(LgBalises, Contenu)
+                        Case -2139583020
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BIUnknown.Add(LgBalises, Contenu)
 
-                    Case -497231320
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BIProjecteurs.Add(LgBalises, Contenu)
+                        Case -497231320
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BIProjecteurs.Add(LgBalises, Contenu)
 
-                    Case 355957241
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BCollisions.Add(LgBalises, Contenu)
+                        Case 355957241
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BCollisions.Add(LgBalises, Contenu)
 
-                    Case 1490639623
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BRender.Add(LgBalises, Contenu)
+                        Case 1490639623
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BRender.Add(LgBalises, Contenu)
 
-                    Case -327146370
-                        'obtenir la longueur  x
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BRelData.Add(LgBalises, Contenu)
+                        Case -327146370
+                            'obtenir la longueur  x
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BRelData.Add(LgBalises, Contenu)
 
-                    Case -721435891
-                        LgBalises = ToBigEndian32(lebr.ReadInt32)
-                        Contenu = ToBigEndian32(lebr.ReadInt32)
-                        BPartTechnique.Add(LgBalises, Contenu)
-                    Case Else
-                        MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!" + Chr(13) + Chr(10) + "Don't use this container.", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-                        ' Skips the key and value of the unknown entry so the next tag still
-                        ' starts 16 bytes after this one.
-                        leStream.Seek(8, SeekOrigin.Current)
-                End Select
+                        Case -721435891
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            Contenu = ToBigEndian32(lebr.ReadInt32)
+                            BPartTechnique.Add(LgBalises, Contenu)
+                        Case Else
+                            MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!" + Chr(13) + Chr(10) + "Don't use this container.", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
+                            ' Skips the key and value of the unknown entry so the next tag still
+                            ' starts 16 bytes after this one.
+                            leStream.Seek(8, SeekOrigin.Current)
+                    End Select
 
-                ' Skips the fourth field of the entry, which is never read.
-                leStream.Seek(4, SeekOrigin.Current)
-            Next
-        End If
-        lebr.Close()
-        leStream.Close()
+                    ' Skips the fourth field of the entry, which is never read.
+                    leStream.Seek(4, SeekOrigin.Current)
+                Next
+            End If
+        Finally
+            lebr.Close()
+            leStream.Close()
+        End Try
 
     End Sub
 

@@ -55,6 +55,11 @@ Module TextureReader
     Private color_1_red As Byte
     Private color_1_green As Byte
     Private color_1_blue As Byte
+    ''' <summary>
+    ''' True while ViewDTX1 decodes a block whose first colour is not above the second: then index
+    ''' 10 is the midpoint and 11 black. TextureInfo clears it before each decode.
+    ''' </summary>
+    Private TroisCouleurs As Boolean = False
 
     ''' <summary>
     ''' Block column and block row of the 4x4 block being placed; reset at the start of every DXT
@@ -78,31 +83,34 @@ Module TextureReader
     ''' </summary>
     Sub MipmapHeader(ByVal pat As String, ByVal offst As Integer, ByVal mmp As Integer)
 
-        ' FileStream(path, FileMode.Open) asks for read/write access, so a read-only or missing
-        ' file throws here. Each routine in this module opens and closes its own handle.
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        ' Read access is enough, so a read-only file can be viewed; a missing file throws here.
+        ' Each routine in this module opens and closes its own handle.
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
 
-        ' The first record therefore covers header bytes +16 to +31: the bytes the decoders read
-        ' as separate 16-bit fields, the 32-bit value at +24 and the skipped flag.
-        myStream.Seek(offst + 16, IO.SeekOrigin.Begin) ' Go to the offset
+        Try
+            ' The first record therefore covers header bytes +16 to +31: the bytes the decoders read
+            ' as separate 16-bit fields, the 32-bit value at +24 and the skipped flag.
+            myStream.Seek(offst + 16, IO.SeekOrigin.Begin) ' Go to the offset
 
-        For i As Integer = 0 To mmp
+            For i As Integer = 0 To mmp
 
-            ' ToBigEndian32 returns up to 4294967295, and CInt throws OverflowException for any
-            ' word with the top bit set.
-            mmpH1 = CInt(ToBigEndian32(myR.ReadInt32))
-            mmpH2 = CInt(ToBigEndian32(myR.ReadInt32))
-            mmpH3 = CInt(ToBigEndian32(myR.ReadInt32))
-            mmpH4 = CInt(ToBigEndian32(myR.ReadInt32))
+                ' ToBigEndian32 returns up to 4294967295, and CInt throws OverflowException for any
+                ' word with the top bit set.
+                mmpH1 = CInt(ToBigEndian32(myR.ReadInt32))
+                mmpH2 = CInt(ToBigEndian32(myR.ReadInt32))
+                mmpH3 = CInt(ToBigEndian32(myR.ReadInt32))
+                mmpH4 = CInt(ToBigEndian32(myR.ReadInt32))
 
-            ' Skips the record body from the current position. A negative mmpH3 moves backwards,
-            ' and a seek before the start of the file throws IOException.
-            myStream.Seek(mmpH3, IO.SeekOrigin.Current)
+                ' Skips the record body from the current position. A negative mmpH3 moves backwards,
+                ' and a seek before the start of the file throws IOException.
+                myStream.Seek(mmpH3, IO.SeekOrigin.Current)
 
-        Next
-        myR.Close()
-        myStream.Close()
+            Next
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
 
     End Sub
     ''' <summary>
@@ -115,6 +123,7 @@ Module TextureReader
 
         ' A big-endian 16-bit value at offset +4: the file bytes 01 00 give 256.
         Dim tf As Integer = TextureFormat(stadiumfile, testureOffset)
+        TroisCouleurs = False
 
         Select Case tf
             Case 256 ' &H100 DXT1
@@ -151,7 +160,7 @@ Module TextureReader
             ' Unknown codes leave TextureF, Transparence and m_Bitmat as they were, so the caller
             ' still sees the previously decoded texture.
             Case Else
-                MessageBox.Show("Texture format= " + tf.ToString, "Format", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.RtlReading, False)
+                MessageBox.Show("Texture format= " + tf.ToString, "Format", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                 Exit Sub
 
         End Select
@@ -188,433 +197,434 @@ Module TextureReader
         Dim pixel14 As Integer = 255
         Dim pixel15 As Integer = 255
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
+        Try
+            ' The counters are module fields, so they must be reset before the loop or a second
+            ' texture would start where the previous one stopped.
+            generator0 = 0
+            generator1 = 0
+            ' Header layout shared by the decoders: fields are big-endian except the two 16-bit values
+            ' at +20 and +22, which are read unswapped. Pixel data starts at +32.
+            myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
 
-        ' The counters are module fields, so they must be reset before the loop or a second
-        ' texture would start where the previous one stopped.
-        generator0 = 0
-        generator1 = 0
-        ' Header layout shared by the decoders: fields are big-endian except the two 16-bit values
-        ' at +20 and +22, which are read unswapped. Pixel data starts at +32.
-        myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
+            ' CInt throws OverflowException if this 32-bit value has its top bit set.
+            Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
+            Dim Headersize As Integer = Pixelsize - 32
 
-        ' CInt throws OverflowException if this 32-bit value has its top bit set.
-        Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
-        Dim Headersize As Integer = Pixelsize - 32
+            ' This is the same field TextureFormat reads at +4, so TBox6 always shows the format code.
+            Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
+            Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
+            Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
 
-        ' This is the same field TextureFormat reads at +4, so TBox6 always shows the format code.
-        Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
-        Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
-        Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
+            Dim Box3, Box4, Box6, Box7, Box8, Box9 As Integer
 
-        Dim Box3, Box4, Box6, Box7, Box8, Box9 As Integer
+            Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
+            ' Box4 and Box6 are read to keep the stream aligned with the header; each read advances
+            ' exactly two bytes.
+            Box4 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box3 = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box3Text As String = Box3.ToString
+            Box6 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box7 = CInt(ToBigEndian16(myR.ReadInt16))
+            ' Declared in the opposite order to ViewDTX1, so TBox8 still gets the value at +22, read
+            ' as an unsigned little-endian UInt16.
+            Box9 = myR.ReadInt16
+            Box8 = myR.ReadUInt16
+            ' The division below is floating-point. A Box5 of 0 gives Infinity or NaN, and CInt then
+            ' throws OverflowException.
+            Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
 
-        Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
-        ' Box4 and Box6 are read to keep the stream aligned with the header; each read advances
-        ' exactly two bytes.
-        Box4 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box3 = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box3Text As String = Box3.ToString
-        Box6 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box7 = CInt(ToBigEndian16(myR.ReadInt16))
-        ' Declared in the opposite order to ViewDTX1, so TBox8 still gets the value at +22, read
-        ' as an unsigned little-endian UInt16.
-        Box9 = myR.ReadInt16
-        Box8 = myR.ReadUInt16
-        ' The division below is floating-point. A Box5 of 0 gives Infinity or NaN, and CInt then
-        ' throws OverflowException.
-        Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
+            ' Rounded ratio of pixel count to Box5, for example 256*256 / 65536 = 1. Only a value of
+            ' exactly 1 makes the loop read the eight alpha bytes of each block.
+            Dim saut As Integer = CInt(BoxWidth * Box2 / Box5)
 
-        ' Rounded ratio of pixel count to Box5, for example 256*256 / 65536 = 1. Only a value of
-        ' exactly 1 makes the loop read the eight alpha bytes of each block.
-        Dim saut As Integer = CInt(BoxWidth * Box2 / Box5)
+            'Mise a jour dans la fenetre
+            TBox1 = Pixelsize
+            TBox2 = BoxWidth
+            TBox3 = Box2
+            TBox4 = Box3
+            TBox7 = Box7
+            TBox8 = Box8
+            TBox5 = Box5
+            TBox6 = YBox1
+            TBox9 = YBox6
 
-        'Mise a jour dans la fenetre
-        TBox1 = Pixelsize
-        TBox2 = BoxWidth
-        TBox3 = Box2
-        TBox4 = Box3
-        TBox7 = Box7
-        TBox8 = Box8
-        TBox5 = Box5
-        TBox6 = YBox1
-        TBox9 = YBox6
+            Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
+            ' Skips the 4 bytes at +28 so the first block is read from +32.
+            myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
+            ' Bitmap throws ArgumentException if width or height is 0.
+            Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
 
-        Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
-        ' Skips the 4 bytes at +28 so the first block is read from +32.
-        myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
-        ' Bitmap throws ArgumentException if width or height is 0.
-        Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
+            ' This is the block count: a 256x128 texture gives 2048 blocks, 64 per row over 32 rows.
+            Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
 
-        ' This is the block count: a 256x128 texture gives 2048 blocks, 64 per row over 32 rows.
-        Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
+            For i As Integer = 0 To NbPixels - 1
 
-        For i As Integer = 0 To NbPixels - 1
+                tabcolor16.Clear()
 
-            tabcolor16.Clear()
+                ' When saut is not 1 the alpha half is not read at all. Each block then advances only
+                ' eight bytes, and pixel0 to pixel15 stay at 255.
+                If saut = 1 Then
 
-            ' When saut is not 1 the alpha half is not read at all. Each block then advances only
-            ' eight bytes, and pixel0 to pixel15 stay at 255.
-            If saut = 1 Then
+                    ' a and h are the two alpha endpoints. b to g hold sixteen 3-bit indices packed
+                    ' little-endian, with pixel 0 in the lowest bits of b.
+                    Dim a As Integer = myR.ReadByte 'Alpha
+                    Dim h As Integer = myR.ReadByte 'Alpha
+                    Dim b As Integer = myR.ReadByte 'Alpha
+                    Dim c As Integer = myR.ReadByte 'Alpha
+                    Dim d As Integer = myR.ReadByte 'Alpha
+                    Dim e As Integer = myR.ReadByte 'Alpha
+                    Dim f As Integer = myR.ReadByte 'Alpha
+                    Dim g As Integer = myR.ReadByte 'Alpha
 
-                ' a and h are the two alpha endpoints. b to g hold sixteen 3-bit indices packed
-                ' little-endian, with pixel 0 in the lowest bits of b.
-                Dim a As Integer = myR.ReadByte 'Alpha
-                Dim h As Integer = myR.ReadByte 'Alpha
-                Dim b As Integer = myR.ReadByte 'Alpha
-                Dim c As Integer = myR.ReadByte 'Alpha
-                Dim d As Integer = myR.ReadByte 'Alpha
-                Dim e As Integer = myR.ReadByte 'Alpha
-                Dim f As Integer = myR.ReadByte 'Alpha
-                Dim g As Integer = myR.ReadByte 'Alpha
+                    Dim ba, bb, bc, bd, be, bf As String
+                    'Conversion en bytes des alphas
+                    ba = otb8(b)
+                    bb = otb8(c)
+                    bc = otb8(d)
+                    bd = otb8(e)
+                    be = otb8(f)
+                    bf = otb8(g)
 
-                Dim ba, bb, bc, bd, be, bf As String
-                'Conversion en bytes des alphas
-                ba = otb8(b)
-                bb = otb8(c)
-                bc = otb8(d)
-                bd = otb8(e)
-                be = otb8(f)
-                bf = otb8(g)
+                    ' With alpha False the eight bytes are still consumed, so the stream stays
+                    ' aligned, but every pixel keeps alpha 255.
+                    If alpha Then
 
-                ' With alpha False the eight bytes are still consumed, so the stream stays
-                ' aligned, but every pixel keeps alpha 255.
-                If alpha Then
+                        Dim atdy1, atdy2, atdy3, atdy4, atdy5, atdy6, atdy7, atdy8, atdy9, atdy10, atdy11, atdy12, atdy13, atdy14, atdy15, atdy16 As Integer
 
-                    Dim atdy1, atdy2, atdy3, atdy4, atdy5, atdy6, atdy7, atdy8, atdy9, atdy10, atdy11, atdy12, atdy13, atdy14, atdy15, atdy16 As Integer
+                        Dim at1 = bf
+                        Dim at2 = be
+                        Dim at3 = bd
+                        Dim at4 = bc
+                        Dim at5 = bb
+                        Dim at6 = ba
 
-                    Dim at1 = bf
-                    Dim at2 = be
-                    Dim at3 = bd
-                    Dim at4 = bc
-                    Dim at5 = bb
-                    Dim at6 = ba
+                        ' Bytes are joined from g down to b, so the 48-character string runs from the
+                        ' highest bit to the lowest. Its first three characters are pixel 15's index
+                        ' and its last three are pixel 0's.
+                        Dim alphabytdy As String = at1 & at2 & at3 & at4 & at5 & at6
 
-                    ' Bytes are joined from g down to b, so the 48-character string runs from the
-                    ' highest bit to the lowest. Its first three characters are pixel 15's index
-                    ' and its last three are pixel 0's.
-                    Dim alphabytdy As String = at1 & at2 & at3 & at4 & at5 & at6
+                        atdy1 = tos(alphabytdy.Substring(0, 3))
+                        atdy2 = tos(alphabytdy.Substring(3, 3))
+                        atdy3 = tos(alphabytdy.Substring(6, 3))
+                        atdy4 = tos(alphabytdy.Substring(9, 3))
+                        atdy5 = tos(alphabytdy.Substring(12, 3))
+                        atdy6 = tos(alphabytdy.Substring(15, 3))
+                        atdy7 = tos(alphabytdy.Substring(18, 3))
+                        atdy8 = tos(alphabytdy.Substring(21, 3))
+                        atdy9 = tos(alphabytdy.Substring(24, 3))
+                        atdy10 = tos(alphabytdy.Substring(27, 3))
+                        atdy11 = tos(alphabytdy.Substring(30, 3))
+                        atdy12 = tos(alphabytdy.Substring(33, 3))
+                        atdy13 = tos(alphabytdy.Substring(36, 3))
+                        atdy14 = tos(alphabytdy.Substring(39, 3))
+                        atdy15 = tos(alphabytdy.Substring(42, 3))
+                        atdy16 = tos(alphabytdy.Substring(45, 3))
 
-                    atdy1 = tos(alphabytdy.Substring(0, 3))
-                    atdy2 = tos(alphabytdy.Substring(3, 3))
-                    atdy3 = tos(alphabytdy.Substring(6, 3))
-                    atdy4 = tos(alphabytdy.Substring(9, 3))
-                    atdy5 = tos(alphabytdy.Substring(12, 3))
-                    atdy6 = tos(alphabytdy.Substring(15, 3))
-                    atdy7 = tos(alphabytdy.Substring(18, 3))
-                    atdy8 = tos(alphabytdy.Substring(21, 3))
-                    atdy9 = tos(alphabytdy.Substring(24, 3))
-                    atdy10 = tos(alphabytdy.Substring(27, 3))
-                    atdy11 = tos(alphabytdy.Substring(30, 3))
-                    atdy12 = tos(alphabytdy.Substring(33, 3))
-                    atdy13 = tos(alphabytdy.Substring(36, 3))
-                    atdy14 = tos(alphabytdy.Substring(39, 3))
-                    atdy15 = tos(alphabytdy.Substring(42, 3))
-                    atdy16 = tos(alphabytdy.Substring(45, 3))
+                        ' Each index 0-7 picks one of the alpha levels built from a and h;
+                        ' AlphaConvertion holds the two modes.
+                        pixel15 = AlphaConvertion(a, h, atdy1)
+                        pixel14 = AlphaConvertion(a, h, atdy2)
+                        pixel13 = AlphaConvertion(a, h, atdy3)
+                        pixel12 = AlphaConvertion(a, h, atdy4)
+                        pixel11 = AlphaConvertion(a, h, atdy5)
+                        pixel10 = AlphaConvertion(a, h, atdy6)
+                        pixel9 = AlphaConvertion(a, h, atdy7)
+                        pixel8 = AlphaConvertion(a, h, atdy8)
+                        pixel7 = AlphaConvertion(a, h, atdy9)
+                        pixel6 = AlphaConvertion(a, h, atdy10)
+                        pixel5 = AlphaConvertion(a, h, atdy11)
+                        pixel4 = AlphaConvertion(a, h, atdy12)
+                        pixel3 = AlphaConvertion(a, h, atdy13)
+                        pixel2 = AlphaConvertion(a, h, atdy14)
+                        pixel1 = AlphaConvertion(a, h, atdy15)
+                        pixel0 = AlphaConvertion(a, h, atdy16)
 
-                    ' Each index 0-7 picks one of the alpha levels built from a and h;
-                    ' AlphaConvertion holds the two modes.
-                    pixel15 = AlphaConvertion(a, h, atdy1)
-                    pixel14 = AlphaConvertion(a, h, atdy2)
-                    pixel13 = AlphaConvertion(a, h, atdy3)
-                    pixel12 = AlphaConvertion(a, h, atdy4)
-                    pixel11 = AlphaConvertion(a, h, atdy5)
-                    pixel10 = AlphaConvertion(a, h, atdy6)
-                    pixel9 = AlphaConvertion(a, h, atdy7)
-                    pixel8 = AlphaConvertion(a, h, atdy8)
-                    pixel7 = AlphaConvertion(a, h, atdy9)
-                    pixel6 = AlphaConvertion(a, h, atdy10)
-                    pixel5 = AlphaConvertion(a, h, atdy11)
-                    pixel4 = AlphaConvertion(a, h, atdy12)
-                    pixel3 = AlphaConvertion(a, h, atdy13)
-                    pixel2 = AlphaConvertion(a, h, atdy14)
-                    pixel1 = AlphaConvertion(a, h, atdy15)
-                    pixel0 = AlphaConvertion(a, h, atdy16)
-
+                    End If
                 End If
-            End If
 
-            Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
 
-            ' The high byte is written first, so ba1 and ba2 are 16-character strings running from
-            ' bit 15 down to bit 0. For example, asc1 = 0 and asc2 = 248 give 1111100000000000:
-            ' red 31, green 0, blue 0.
-            Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
+                ' The high byte is written first, so ba1 and ba2 are 16-character strings running from
+                ' bit 15 down to bit 0. For example, asc1 = 0 and asc2 = 248 give 1111100000000000:
+                ' red 31, green 0, blue 0.
+                Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
 
-            'Conversion en bytes de la zone couleurs
-            ba1 = otb8(asc2) & otb8(asc1)
-            ba2 = otb8(asc4) & otb8(asc3)
-            ba3 = otb8(asc5)
-            ba4 = otb8(asc6)
-            ba5 = otb8(asc7)
-            ba6 = otb8(asc8)
-
-
-            ' conversion des zones couleurs (ba1, ba2)
-            Dim Red0 As String = ba1.ToString.Substring(0, 5)
-            ' Green takes the six bits after red, starting at character 5. Blue is the last five.
-            Dim Green0 As String = ba1.ToString.Substring(5, 6)
-            Dim Blue0 As String = ba1.ToString.Substring(11, 5)
-            Dim Red1 As String = ba2.ToString.Substring(0, 5)
-            Dim Green1 As String = ba2.ToString.Substring(5, 6)
-            Dim Blue1 As String = ba2.ToString.Substring(11, 5)
-
-            ' tos turns the bit strings back into numbers: 0-31 for red and blue, 0-63 for green.
-            ' Convertion5vers8 and Convertion6vers8 widen them to 8 bits in the calls below.
-            color_0_red = tos(Red0)
-            color_0_green = tos(Green0)
-            color_0_blue = tos(Blue0)
-            color_1_red = tos(Red1)
-            color_1_green = tos(Green1)
-            color_1_blue = tos(Blue1)
-
-            Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
-
-            ' Pixel order starts from the lowest two bits of each row byte. The byte 11100100
-            ' gives pixel 0 index 00, pixel 1 01, pixel 2 10 and pixel 3 11. ba3 to ba6 are rows 0
-            ' to 3.
-            inc0 = ba3.Substring(6, 2)
-            inc1 = ba3.Substring(4, 2)
-            inc2 = ba3.Substring(2, 2)
-            inc3 = ba3.Substring(0, 2)
-            inc4 = ba4.Substring(6, 2)
-            inc5 = ba4.Substring(4, 2)
-            inc6 = ba4.Substring(2, 2)
-            inc7 = ba4.Substring(0, 2)
-            Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
-            inc8 = ba5.Substring(6, 2)
-            inc9 = ba5.Substring(4, 2)
-            inc10 = ba5.Substring(2, 2)
-            inc11 = ba5.Substring(0, 2)
-            inc12 = ba6.Substring(6, 2)
-            inc13 = ba6.Substring(4, 2)
-            inc14 = ba6.Substring(2, 2)
-            inc15 = ba6.Substring(0, 2)
-
-            Dim R0, G0, B0, R1, G1, B1 As Integer
-            Dim R2, G2, B2, R3, G3, B3 As Integer
-            Dim R4, G4, B4, R5, G5, B5 As Integer
-            Dim R6, G6, B6, R7, G7, B7 As Integer
-            Dim R8, G8, B8, R9, G9, B9 As Integer
-            Dim R10, G10, B10, R11, G11, B11 As Integer
-            Dim R12, G12, B12, R13, G13, B13 As Integer
-            Dim R14, G14, B14, R15, G15, B15 As Integer
+                'Conversion en bytes de la zone couleurs
+                ba1 = otb8(asc2) & otb8(asc1)
+                ba2 = otb8(asc4) & otb8(asc3)
+                ba3 = otb8(asc5)
+                ba4 = otb8(asc6)
+                ba5 = otb8(asc7)
+                ba6 = otb8(asc8)
 
 
-            ' Each channel is interpolated on its own from the two widened endpoints, using the
-            ' pixel's 2-bit index.
-            R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
-            G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
-            B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
-            If R0 > 255 Or G0 > 255 Or B0 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                ' conversion des zones couleurs (ba1, ba2)
+                Dim Red0 As String = ba1.ToString.Substring(0, 5)
+                ' Green takes the six bits after red, starting at character 5. Blue is the last five.
+                Dim Green0 As String = ba1.ToString.Substring(5, 6)
+                Dim Blue0 As String = ba1.ToString.Substring(11, 5)
+                Dim Red1 As String = ba2.ToString.Substring(0, 5)
+                Dim Green1 As String = ba2.ToString.Substring(5, 6)
+                Dim Blue1 As String = ba2.ToString.Substring(11, 5)
 
-                tabcolor16.Add(Color.FromArgb(pixel0, R0, G0, B0))
-            End If
-            R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
-            G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
-            B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
-            If R1 > 255 Or G1 > 255 Or B1 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                ' tos turns the bit strings back into numbers: 0-31 for red and blue, 0-63 for green.
+                ' Convertion5vers8 and Convertion6vers8 widen them to 8 bits in the calls below.
+                color_0_red = tos(Red0)
+                color_0_green = tos(Green0)
+                color_0_blue = tos(Blue0)
+                color_1_red = tos(Red1)
+                color_1_green = tos(Green1)
+                color_1_blue = tos(Blue1)
 
-                tabcolor16.Add(Color.FromArgb(pixel1, R1, G1, B1))
-            End If
-            R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
-            G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
-            B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
-            If R2 > 255 Or G2 > 255 Or B2 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
 
-                tabcolor16.Add(Color.FromArgb(pixel2, R2, G2, B2))
-            End If
-            R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
-            G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
-            B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
-            If R3 > 255 Or G3 > 255 Or B3 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                ' Pixel order starts from the lowest two bits of each row byte. The byte 11100100
+                ' gives pixel 0 index 00, pixel 1 01, pixel 2 10 and pixel 3 11. ba3 to ba6 are rows 0
+                ' to 3.
+                inc0 = ba3.Substring(6, 2)
+                inc1 = ba3.Substring(4, 2)
+                inc2 = ba3.Substring(2, 2)
+                inc3 = ba3.Substring(0, 2)
+                inc4 = ba4.Substring(6, 2)
+                inc5 = ba4.Substring(4, 2)
+                inc6 = ba4.Substring(2, 2)
+                inc7 = ba4.Substring(0, 2)
+                Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
+                inc8 = ba5.Substring(6, 2)
+                inc9 = ba5.Substring(4, 2)
+                inc10 = ba5.Substring(2, 2)
+                inc11 = ba5.Substring(0, 2)
+                inc12 = ba6.Substring(6, 2)
+                inc13 = ba6.Substring(4, 2)
+                inc14 = ba6.Substring(2, 2)
+                inc15 = ba6.Substring(0, 2)
 
-                tabcolor16.Add(Color.FromArgb(pixel3, R3, G3, B3))
-            End If
+                Dim R0, G0, B0, R1, G1, B1 As Integer
+                Dim R2, G2, B2, R3, G3, B3 As Integer
+                Dim R4, G4, B4, R5, G5, B5 As Integer
+                Dim R6, G6, B6, R7, G7, B7 As Integer
+                Dim R8, G8, B8, R9, G9, B9 As Integer
+                Dim R10, G10, B10, R11, G11, B11 As Integer
+                Dim R12, G12, B12, R13, G13, B13 As Integer
+                Dim R14, G14, B14, R15, G15, B15 As Integer
 
-            R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
-            G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
-            B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
-            If R4 > 255 Or G4 > 255 Or B4 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
 
-                tabcolor16.Add(Color.FromArgb(pixel4, R4, G4, B4))
-            End If
-            R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
-            G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
-            B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
-            If R5 > 255 Or G5 > 255 Or B5 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                ' Each channel is interpolated on its own from the two widened endpoints, using the
+                ' pixel's 2-bit index.
+                R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
+                G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
+                B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
+                If R0 > 255 Or G0 > 255 Or B0 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel5, R5, G5, B5))
-            End If
-            R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
-            G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
-            B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
-            If R6 > 255 Or G6 > 255 Or B6 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel0, R0, G0, B0))
+                End If
+                R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
+                G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
+                B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
+                If R1 > 255 Or G1 > 255 Or B1 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel6, R6, G6, B6))
-            End If
-            R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
-            G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
-            B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
-            If R7 > 255 Or G7 > 255 Or B7 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel1, R1, G1, B1))
+                End If
+                R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
+                G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
+                B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
+                If R2 > 255 Or G2 > 255 Or B2 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel7, R7, G7, B7))
-            End If
-            R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
-            G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
-            B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
-            If R8 > 255 Or G8 > 255 Or B8 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel2, R2, G2, B2))
+                End If
+                R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
+                G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
+                B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
+                If R3 > 255 Or G3 > 255 Or B3 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel8, R8, G8, B8))
-            End If
-            R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
-            G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
-            B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
-            If R9 > 255 Or G9 > 255 Or B9 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel3, R3, G3, B3))
+                End If
 
-                tabcolor16.Add(Color.FromArgb(pixel9, R9, G9, B9))
-            End If
-            R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
-            G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
-            B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
-            If R10 > 255 Or G10 > 255 Or B10 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
+                G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
+                B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
+                If R4 > 255 Or G4 > 255 Or B4 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel10, R10, G10, B10))
-            End If
-            R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
-            G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
-            B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
-            If R11 > 255 Or G11 > 255 Or B11 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel4, R4, G4, B4))
+                End If
+                R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
+                G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
+                B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
+                If R5 > 255 Or G5 > 255 Or B5 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel11, R11, G11, B11))
-            End If
+                    tabcolor16.Add(Color.FromArgb(pixel5, R5, G5, B5))
+                End If
+                R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
+                G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
+                B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
+                If R6 > 255 Or G6 > 255 Or B6 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-            R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
-            G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
-            B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
-            If R12 > 255 Or G12 > 255 Or B12 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel6, R6, G6, B6))
+                End If
+                R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
+                G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
+                B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
+                If R7 > 255 Or G7 > 255 Or B7 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel12, R12, G12, B12))
-            End If
-            R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
-            G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
-            B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
-            If R13 > 255 Or G13 > 255 Or B13 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel7, R7, G7, B7))
+                End If
+                R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
+                G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
+                B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
+                If R8 > 255 Or G8 > 255 Or B8 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel13, R13, G13, B13))
-            End If
+                    tabcolor16.Add(Color.FromArgb(pixel8, R8, G8, B8))
+                End If
+                R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
+                G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
+                B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
+                If R9 > 255 Or G9 > 255 Or B9 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-            R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
-            G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
-            B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
-            If R14 > 255 Or G14 > 255 Or B14 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel9, R9, G9, B9))
+                End If
+                R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
+                G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
+                B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
+                If R10 > 255 Or G10 > 255 Or B10 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                tabcolor16.Add(Color.FromArgb(pixel14, R14, G14, B14))
-            End If
+                    tabcolor16.Add(Color.FromArgb(pixel10, R10, G10, B10))
+                End If
+                R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
+                G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
+                B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
+                If R11 > 255 Or G11 > 255 Or B11 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-            R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
-            G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
-            B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
-            If R15 > 255 Or G15 > 255 Or B15 > 255 Then
-                tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
-            Else
+                    tabcolor16.Add(Color.FromArgb(pixel11, R11, G11, B11))
+                End If
 
-                tabcolor16.Add(Color.FromArgb(pixel15, R15, G15, B15))
-            End If
+                R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
+                G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
+                B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
+                If R12 > 255 Or G12 > 255 Or B12 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-            ' Checked before drawing, so it is the block after the last one of a row that wraps.
-            ' With width 8, blocks 0 and 1 go to columns 0 and 1, and block 2 finds generator0 = 2
-            ' and moves to column 0 of the next row.
-            If generator0 = (BoxWidth / 4) Then
-                generator0 = 0
-                generator1 = generator1 + 1
-            End If
-            ' Stops before drawing below the last block row if the block count runs past the
-            ' bitmap.
-            If generator1 = Box2 / 4 Then Exit For
+                    tabcolor16.Add(Color.FromArgb(pixel12, R12, G12, B12))
+                End If
+                R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
+                G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
+                B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
+                If R13 > 255 Or G13 > 255 Or B13 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-            ' Block entry g2 goes to x = g2 Mod 4 and y = g2 \ 4 inside the block, so the 16
-            ' colours are laid out row by row.
-            For g2 = 0 To tabcolor16.Count - 1
-                Dim x0 As Integer = 0
-                Dim y0 As Integer = 0
-                If g2 = 0 Then x0 = 0
-                If g2 = 1 Then x0 = 1
-                If g2 = 2 Then x0 = 2
-                If g2 = 3 Then x0 = 3
-                If g2 = 4 Then x0 = 0
-                If g2 = 5 Then x0 = 1
-                If g2 = 6 Then x0 = 2
-                If g2 = 7 Then x0 = 3
-                If g2 = 8 Then x0 = 0
-                If g2 = 9 Then x0 = 1
-                If g2 = 10 Then x0 = 2
-                If g2 = 11 Then x0 = 3
-                If g2 = 12 Then x0 = 0
-                If g2 = 13 Then x0 = 1
-                If g2 = 14 Then x0 = 2
-                If g2 = 15 Then x0 = 3
+                    tabcolor16.Add(Color.FromArgb(pixel13, R13, G13, B13))
+                End If
 
-                If g2 > 3 And g2 < 8 Then y0 = 1
-                If g2 > 7 And g2 < 12 Then y0 = 2
-                If g2 > 11 And g2 < 16 Then y0 = 3
+                R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
+                G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
+                B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
+                If R14 > 255 Or G14 > 255 Or B14 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
 
-                ' Absolute pixel is block column*4 + x0 and block row*4 + y0. For example, block
-                ' (3, 2) entry 6 lands at (14, 9).
-                bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+                    tabcolor16.Add(Color.FromArgb(pixel14, R14, G14, B14))
+                End If
+
+                R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
+                G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
+                B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
+                If R15 > 255 Or G15 > 255 Or B15 > 255 Then
+                    tabcolor16.Add(Color.FromArgb(0, 0, 0, 0))
+                Else
+
+                    tabcolor16.Add(Color.FromArgb(pixel15, R15, G15, B15))
+                End If
+
+                ' Checked before drawing, so it is the block after the last one of a row that wraps.
+                ' With width 8, blocks 0 and 1 go to columns 0 and 1, and block 2 finds generator0 = 2
+                ' and moves to column 0 of the next row.
+                If generator0 = (BoxWidth / 4) Then
+                    generator0 = 0
+                    generator1 = generator1 + 1
+                End If
+                ' Stops before drawing below the last block row if the block count runs past the
+                ' bitmap.
+                If generator1 = Box2 / 4 Then Exit For
+
+                ' Block entry g2 goes to x = g2 Mod 4 and y = g2 \ 4 inside the block, so the 16
+                ' colours are laid out row by row.
+                For g2 = 0 To tabcolor16.Count - 1
+                    Dim x0 As Integer = 0
+                    Dim y0 As Integer = 0
+                    If g2 = 0 Then x0 = 0
+                    If g2 = 1 Then x0 = 1
+                    If g2 = 2 Then x0 = 2
+                    If g2 = 3 Then x0 = 3
+                    If g2 = 4 Then x0 = 0
+                    If g2 = 5 Then x0 = 1
+                    If g2 = 6 Then x0 = 2
+                    If g2 = 7 Then x0 = 3
+                    If g2 = 8 Then x0 = 0
+                    If g2 = 9 Then x0 = 1
+                    If g2 = 10 Then x0 = 2
+                    If g2 = 11 Then x0 = 3
+                    If g2 = 12 Then x0 = 0
+                    If g2 = 13 Then x0 = 1
+                    If g2 = 14 Then x0 = 2
+                    If g2 = 15 Then x0 = 3
+
+                    If g2 > 3 And g2 < 8 Then y0 = 1
+                    If g2 > 7 And g2 < 12 Then y0 = 2
+                    If g2 > 11 And g2 < 16 Then y0 = 3
+
+                    ' Absolute pixel is block column*4 + x0 and block row*4 + y0. For example, block
+                    ' (3, 2) entry 6 lands at (14, 9).
+                    bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+
+                Next
+                If generator1 = Box2 / 4 Then Exit For
+                ' Advanced after drawing, so the next block's wrap check sees the column just used
+                ' plus one.
+                generator0 = generator0 + 1
 
             Next
-            If generator1 = Box2 / 4 Then Exit For
-            ' Advanced after drawing, so the next block's wrap check sees the column just used
-            ' plus one.
-            generator0 = generator0 + 1
 
-        Next
-
-        ' Assigned only after every block is placed, so an exception during decoding leaves the
-        ' previous bitmap in place.
-        m_Bitmat = bmp
-
-        myR.Close()
-        myStream.Close()
+            ' Assigned only after every block is placed, so an exception during decoding leaves the
+            ' previous bitmap in place.
+            m_Bitmat = bmp
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -624,251 +634,254 @@ Module TextureReader
     ''' </summary>
     Private Sub ViewDTX1(ByVal pat As String, ByVal offs As Integer, ByVal alpha As Boolean)
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
+        Try
+            generator0 = 0
+            generator1 = 0
 
-        generator0 = 0
-        generator1 = 0
+            myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
 
-        myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
+            Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
+            Dim Headersize As Integer = Pixelsize - 32
 
-        Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
-        Dim Headersize As Integer = Pixelsize - 32
+            Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
+            Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6 
+            Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
 
-        Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
-        Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6 
-        Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
+            Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
+            Dim Box4 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box3 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box6 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box7 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            ' Box8 is the raw Int16 at +20 and Box9 the raw UInt16 at +22, the reverse of the naming
+            ' in ViewDTX5 and ViewDTX3. TBox8 gets the +22 value in every decoder.
+            Dim Box8 As Integer = myR.ReadInt16
+            Dim Box9 As Integer = myR.ReadUInt16
+            Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
 
-        Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
-        Dim Box4 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box3 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box6 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box7 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        ' Box8 is the raw Int16 at +20 and Box9 the raw UInt16 at +22, the reverse of the naming
-        ' in ViewDTX5 and ViewDTX3. TBox8 gets the +22 value in every decoder.
-        Dim Box8 As Integer = myR.ReadInt16
-        Dim Box9 As Integer = myR.ReadUInt16
-        Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
+            'Mise a jour dans la fenetre
+            TBox1 = Pixelsize
+            TBox6 = YBox1
+            TBox2 = BoxWidth
+            TBox3 = Box2
+            TBox4 = Box3
+            TBox5 = Box5
+            TBox7 = Box7
+            TBox8 = Box9
+            TBox9 = YBox6
 
-        'Mise a jour dans la fenetre
-        TBox1 = Pixelsize
-        TBox6 = YBox1
-        TBox2 = BoxWidth
-        TBox3 = Box2
-        TBox4 = Box3
-        TBox5 = Box5
-        TBox7 = Box7
-        TBox8 = Box9
-        TBox9 = YBox6
+            ' Block count. For example, 128x64 gives 512 blocks of 8 bytes, which is 4096 bytes of
+            ' data after the header.
+            Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
+            myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
+            Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
 
-        ' Block count. For example, 128x64 gives 512 blocks of 8 bytes, which is 4096 bytes of
-        ' data after the header.
-        Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
-        myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
-        Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
+            For i As Integer = 0 To NbPixels - 1
 
-        For i As Integer = 0 To NbPixels - 1
-
-            tabcolor16.Clear()
-
-
-            ' Same colour-block layout as in ViewDTX5: c0 and c1 as little-endian RGB565, then one
-            ' index byte per row with pixel 0 in the lowest two bits.
-            Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-
-            Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
-            'Conversion en bytes de la zone couleurs
-            ba1 = otb8(asc2) & otb8(asc1)
-            ba2 = otb8(asc4) & otb8(asc3)
-            ba3 = otb8(asc5)
-            ba4 = otb8(asc6)
-            ba5 = otb8(asc7)
-            ba6 = otb8(asc8)
-
-            ' conversion des zones couleurs (ba1, ba2)
-            Dim Red0 As String = ba1.ToString.Substring(0, 5)
-            Dim Green0 As String = ba1.ToString.Substring(5, 6)
-            Dim Blue0 As String = ba1.ToString.Substring(11, 5)
-            Dim Red1 As String = ba2.ToString.Substring(0, 5)
-            Dim Green1 As String = ba2.ToString.Substring(5, 6)
-            Dim Blue1 As String = ba2.ToString.Substring(11, 5)
-
-            color_0_red = tos(Red0)
-            color_0_green = tos(Green0)
-            color_0_blue = tos(Blue0)
-            color_1_red = tos(Red1)
-            color_1_green = tos(Green1)
-            color_1_blue = tos(Blue1)
-
-            Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
-
-            inc0 = ba3.Substring(6, 2)
-            inc1 = ba3.Substring(4, 2)
-            inc2 = ba3.Substring(2, 2)
-            inc3 = ba3.Substring(0, 2)
-            inc4 = ba4.Substring(6, 2)
-            inc5 = ba4.Substring(4, 2)
-            inc6 = ba4.Substring(2, 2)
-            inc7 = ba4.Substring(0, 2)
-            Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
-            inc8 = ba5.Substring(6, 2)
-            inc9 = ba5.Substring(4, 2)
-            inc10 = ba5.Substring(2, 2)
-            inc11 = ba5.Substring(0, 2)
-            inc12 = ba6.Substring(6, 2)
-            inc13 = ba6.Substring(4, 2)
-            inc14 = ba6.Substring(2, 2)
-            inc15 = ba6.Substring(0, 2)
-
-            Dim R0, G0, B0, R1, G1, B1 As Integer
-            Dim R2, G2, B2, R3, G3, B3 As Integer
-            Dim R4, G4, B4, R5, G5, B5 As Integer
-            Dim R6, G6, B6, R7, G7, B7 As Integer
-            Dim R8, G8, B8, R9, G9, B9 As Integer
-            Dim R10, G10, B10, R11, G11, B11 As Integer
-            Dim R12, G12, B12, R13, G13, B13 As Integer
-            Dim R14, G14, B14, R15, G15, B15 As Integer
+                tabcolor16.Clear()
 
 
-            R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
-            G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
-            B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
-            ' Color.FromArgb with three arguments sets alpha to 255.
-            tabcolor16.Add(Color.FromArgb(R0, G0, B0))
+                ' Same colour-block layout as in ViewDTX5: c0 and c1 as little-endian RGB565, then one
+                ' index byte per row with pixel 0 in the lowest two bits.
+                Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
 
-            R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
-            G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
-            B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
-            tabcolor16.Add(Color.FromArgb(R1, G1, B1))
+                Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
+                'Conversion en bytes de la zone couleurs
+                ba1 = otb8(asc2) & otb8(asc1)
+                ba2 = otb8(asc4) & otb8(asc3)
+                ba3 = otb8(asc5)
+                ba4 = otb8(asc6)
+                ba5 = otb8(asc7)
+                ba6 = otb8(asc8)
 
+                ' conversion des zones couleurs (ba1, ba2)
+                Dim Red0 As String = ba1.ToString.Substring(0, 5)
+                Dim Green0 As String = ba1.ToString.Substring(5, 6)
+                Dim Blue0 As String = ba1.ToString.Substring(11, 5)
+                Dim Red1 As String = ba2.ToString.Substring(0, 5)
+                Dim Green1 As String = ba2.ToString.Substring(5, 6)
+                Dim Blue1 As String = ba2.ToString.Substring(11, 5)
 
-            R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
-            G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
-            B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
-            tabcolor16.Add(Color.FromArgb(R2, G2, B2))
+                color_0_red = tos(Red0)
+                color_0_green = tos(Green0)
+                color_0_blue = tos(Blue0)
+                color_1_red = tos(Red1)
+                color_1_green = tos(Green1)
+                color_1_blue = tos(Blue1)
+                ' c0 not above c1, as 16-bit values, is the block's three-colour mode.
+                TroisCouleurs = Convert.ToInt32(ba1, 2) <= Convert.ToInt32(ba2, 2)
 
-            R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
-            G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
-            B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
-            tabcolor16.Add(Color.FromArgb(R3, G3, B3))
+                Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
 
+                inc0 = ba3.Substring(6, 2)
+                inc1 = ba3.Substring(4, 2)
+                inc2 = ba3.Substring(2, 2)
+                inc3 = ba3.Substring(0, 2)
+                inc4 = ba4.Substring(6, 2)
+                inc5 = ba4.Substring(4, 2)
+                inc6 = ba4.Substring(2, 2)
+                inc7 = ba4.Substring(0, 2)
+                Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
+                inc8 = ba5.Substring(6, 2)
+                inc9 = ba5.Substring(4, 2)
+                inc10 = ba5.Substring(2, 2)
+                inc11 = ba5.Substring(0, 2)
+                inc12 = ba6.Substring(6, 2)
+                inc13 = ba6.Substring(4, 2)
+                inc14 = ba6.Substring(2, 2)
+                inc15 = ba6.Substring(0, 2)
 
-            R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
-            G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
-            B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
-            tabcolor16.Add(Color.FromArgb(R4, G4, B4))
-
-            R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
-            G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
-            B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
-            tabcolor16.Add(Color.FromArgb(R5, G5, B5))
-
-
-            R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
-            G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
-            B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
-            tabcolor16.Add(Color.FromArgb(R6, G6, B6))
-
-            R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
-            G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
-            B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
-            tabcolor16.Add(Color.FromArgb(R7, G7, B7))
-
-            R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
-            G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
-            B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
-            tabcolor16.Add(Color.FromArgb(R8, G8, B8))
-
-            R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
-            G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
-            B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
-            tabcolor16.Add(Color.FromArgb(R9, G9, B9))
-
-            R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
-            G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
-            B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
-            tabcolor16.Add(Color.FromArgb(R10, G10, B10))
-
-            R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
-            G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
-            B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
-            tabcolor16.Add(Color.FromArgb(R11, G11, B11))
-
-
-            R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
-            G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
-            B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
-            tabcolor16.Add(Color.FromArgb(R12, G12, B12))
-
-            R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
-            G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
-            B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
-            tabcolor16.Add(Color.FromArgb(R13, G13, B13))
+                Dim R0, G0, B0, R1, G1, B1 As Integer
+                Dim R2, G2, B2, R3, G3, B3 As Integer
+                Dim R4, G4, B4, R5, G5, B5 As Integer
+                Dim R6, G6, B6, R7, G7, B7 As Integer
+                Dim R8, G8, B8, R9, G9, B9 As Integer
+                Dim R10, G10, B10, R11, G11, B11 As Integer
+                Dim R12, G12, B12, R13, G13, B13 As Integer
+                Dim R14, G14, B14, R15, G15, B15 As Integer
 
 
-            R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
-            G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
-            B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
-            tabcolor16.Add(Color.FromArgb(R14, G14, B14))
+                R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
+                G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
+                B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
+                ' Color.FromArgb with three arguments sets alpha to 255.
+                tabcolor16.Add(Color.FromArgb(R0, G0, B0))
 
-            R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
-            G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
-            B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
-            tabcolor16.Add(Color.FromArgb(R15, G15, B15))
+                R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
+                G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
+                B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
+                tabcolor16.Add(Color.FromArgb(R1, G1, B1))
 
-            ' Same row wrap as in ViewDTX5: the width must be a multiple of 4 or the column never
-            ' resets.
-            If generator0 = (BoxWidth / 4) Then
-                generator0 = 0
-                generator1 = generator1 + 1
 
-            End If
-            If generator1 = Box2 / 4 Then Exit For
+                R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
+                G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
+                B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
+                tabcolor16.Add(Color.FromArgb(R2, G2, B2))
 
-            For g2 = 0 To tabcolor16.Count - 1
-                Dim x0 As Integer = 0
-                Dim y0 As Integer = 0
-                If g2 = 0 Then x0 = 0
-                If g2 = 1 Then x0 = 1
-                If g2 = 2 Then x0 = 2
-                If g2 = 3 Then x0 = 3
-                If g2 = 4 Then x0 = 0
-                If g2 = 5 Then x0 = 1
-                If g2 = 6 Then x0 = 2
-                If g2 = 7 Then x0 = 3
-                If g2 = 8 Then x0 = 0
-                If g2 = 9 Then x0 = 1
-                If g2 = 10 Then x0 = 2
-                If g2 = 11 Then x0 = 3
-                If g2 = 12 Then x0 = 0
-                If g2 = 13 Then x0 = 1
-                If g2 = 14 Then x0 = 2
-                If g2 = 15 Then x0 = 3
+                R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
+                G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
+                B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
+                tabcolor16.Add(Color.FromArgb(R3, G3, B3))
 
-                If g2 > 3 And g2 < 8 Then y0 = 1
-                If g2 > 7 And g2 < 12 Then y0 = 2
-                If g2 > 11 And g2 < 16 Then y0 = 3
 
-                bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+                R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
+                G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
+                B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
+                tabcolor16.Add(Color.FromArgb(R4, G4, B4))
+
+                R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
+                G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
+                B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
+                tabcolor16.Add(Color.FromArgb(R5, G5, B5))
+
+
+                R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
+                G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
+                B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
+                tabcolor16.Add(Color.FromArgb(R6, G6, B6))
+
+                R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
+                G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
+                B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
+                tabcolor16.Add(Color.FromArgb(R7, G7, B7))
+
+                R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
+                G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
+                B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
+                tabcolor16.Add(Color.FromArgb(R8, G8, B8))
+
+                R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
+                G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
+                B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
+                tabcolor16.Add(Color.FromArgb(R9, G9, B9))
+
+                R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
+                G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
+                B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
+                tabcolor16.Add(Color.FromArgb(R10, G10, B10))
+
+                R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
+                G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
+                B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
+                tabcolor16.Add(Color.FromArgb(R11, G11, B11))
+
+
+                R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
+                G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
+                B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
+                tabcolor16.Add(Color.FromArgb(R12, G12, B12))
+
+                R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
+                G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
+                B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
+                tabcolor16.Add(Color.FromArgb(R13, G13, B13))
+
+
+                R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
+                G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
+                B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
+                tabcolor16.Add(Color.FromArgb(R14, G14, B14))
+
+                R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
+                G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
+                B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
+                tabcolor16.Add(Color.FromArgb(R15, G15, B15))
+
+                ' Same row wrap as in ViewDTX5: the width must be a multiple of 4 or the column never
+                ' resets.
+                If generator0 = (BoxWidth / 4) Then
+                    generator0 = 0
+                    generator1 = generator1 + 1
+
+                End If
+                If generator1 = Box2 / 4 Then Exit For
+
+                For g2 = 0 To tabcolor16.Count - 1
+                    Dim x0 As Integer = 0
+                    Dim y0 As Integer = 0
+                    If g2 = 0 Then x0 = 0
+                    If g2 = 1 Then x0 = 1
+                    If g2 = 2 Then x0 = 2
+                    If g2 = 3 Then x0 = 3
+                    If g2 = 4 Then x0 = 0
+                    If g2 = 5 Then x0 = 1
+                    If g2 = 6 Then x0 = 2
+                    If g2 = 7 Then x0 = 3
+                    If g2 = 8 Then x0 = 0
+                    If g2 = 9 Then x0 = 1
+                    If g2 = 10 Then x0 = 2
+                    If g2 = 11 Then x0 = 3
+                    If g2 = 12 Then x0 = 0
+                    If g2 = 13 Then x0 = 1
+                    If g2 = 14 Then x0 = 2
+                    If g2 = 15 Then x0 = 3
+
+                    If g2 > 3 And g2 < 8 Then y0 = 1
+                    If g2 > 7 And g2 < 12 Then y0 = 2
+                    If g2 > 11 And g2 < 16 Then y0 = 3
+
+                    bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+
+                Next
+                If generator1 = Box2 / 4 Then Exit For
+                generator0 = generator0 + 1
+
 
             Next
-            If generator1 = Box2 / 4 Then Exit For
-            generator0 = generator0 + 1
 
-
-        Next
-
-        m_Bitmat = bmp
-
-        myR.Close()
-        myStream.Close()
+            m_Bitmat = bmp
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
     End Sub
 
 
@@ -895,323 +908,324 @@ Module TextureReader
         Dim pixel14 As Integer = 255
         Dim pixel15 As Integer = 255
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
+        Try
+            generator0 = 0
+            generator1 = 0
 
-        generator0 = 0
-        generator1 = 0
+            myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
 
-        myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
+            Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
+            Dim Headersize As Integer = Pixelsize - 32
 
-        Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
-        Dim Headersize As Integer = Pixelsize - 32
+            Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
+            Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
+            Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
 
-        Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
-        Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
-        Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
+            Dim Box3, Box4, Box6, Box7, Box8, Box9 As Integer
 
-        Dim Box3, Box4, Box6, Box7, Box8, Box9 As Integer
+            Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
+            Box4 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box3 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box6 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box7 = CInt(ToBigEndian16(myR.ReadInt16))
+            Box9 = myR.ReadInt16
+            Box8 = myR.ReadUInt16
+            Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
 
-        Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
-        Box4 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box3 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box6 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box7 = CInt(ToBigEndian16(myR.ReadInt16))
-        Box9 = myR.ReadInt16
-        Box8 = myR.ReadUInt16
-        Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
+            'Mise a jour dans la fenetre
 
-        'Mise a jour dans la fenetre
+            TBox2 = BoxWidth
+            TBox1 = Pixelsize
+            TBox3 = Box2
+            TBox4 = Box3
+            TBox7 = Box7
+            TBox8 = Box8
+            TBox5 = Box5
+            TBox6 = YBox1
+            TBox9 = YBox6
+            Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
+            myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
+            Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
 
-        TBox2 = BoxWidth
-        TBox1 = Pixelsize
-        TBox3 = Box2
-        TBox4 = Box3
-        TBox7 = Box7
-        TBox8 = Box8
-        TBox5 = Box5
-        TBox6 = YBox1
-        TBox9 = YBox6
-        Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
-        myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
-        Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
+            Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
 
-        Dim NbPixels As Integer = CInt((BoxWidth * Box2) / 16)
+            For i As Integer = 0 To NbPixels - 1
 
-        For i As Integer = 0 To NbPixels - 1
+                tabcolor16.Clear()
 
-            tabcolor16.Clear()
+                ' Always read, whatever alpha is, so every block advances 16 bytes.
+                Dim a As Integer = myR.ReadByte 'Alpha
+                Dim h As Integer = myR.ReadByte 'Alpha
+                Dim b As Integer = myR.ReadByte 'Alpha
+                Dim c As Integer = myR.ReadByte 'Alpha
+                Dim d As Integer = myR.ReadByte 'Alpha
+                Dim e As Integer = myR.ReadByte 'Alpha
+                Dim f As Integer = myR.ReadByte 'Alpha
+                Dim g As Integer = myR.ReadByte 'Alpha
 
-            ' Always read, whatever alpha is, so every block advances 16 bytes.
-            Dim a As Integer = myR.ReadByte 'Alpha
-            Dim h As Integer = myR.ReadByte 'Alpha
-            Dim b As Integer = myR.ReadByte 'Alpha
-            Dim c As Integer = myR.ReadByte 'Alpha
-            Dim d As Integer = myR.ReadByte 'Alpha
-            Dim e As Integer = myR.ReadByte 'Alpha
-            Dim f As Integer = myR.ReadByte 'Alpha
-            Dim g As Integer = myR.ReadByte 'Alpha
+                Dim ba, bb, bc, bd, be, bf, bg, bh As String
+                'Conversion en bytes des alphas
+                ba = otb8(a)
+                bb = otb8(h)
+                bc = otb8(b)
+                bd = otb8(c)
+                be = otb8(d)
+                bf = otb8(e)
+                bg = otb8(f)
+                bh = otb8(g)
 
-            Dim ba, bb, bc, bd, be, bf, bg, bh As String
-            'Conversion en bytes des alphas
-            ba = otb8(a)
-            bb = otb8(h)
-            bc = otb8(b)
-            bd = otb8(c)
-            be = otb8(d)
-            bf = otb8(e)
-            bg = otb8(f)
-            bh = otb8(g)
+                ' With alpha False the alpha bytes are passed over and pixel0 to pixel15 stay at 255,
+                ' so the output is opaque.
+                If alpha Then
 
-            ' With alpha False the alpha bytes are passed over and pixel0 to pixel15 stay at 255,
-            ' so the output is opaque.
-            If alpha Then
+                    Dim atdy1, atdy2, atdy3, atdy4, atdy5, atdy6, atdy7, atdy8, atdy9, atdy10, atdy11, atdy12, atdy13, atdy14, atdy15, atdy16 As Integer
 
-                Dim atdy1, atdy2, atdy3, atdy4, atdy5, atdy6, atdy7, atdy8, atdy9, atdy10, atdy11, atdy12, atdy13, atdy14, atdy15, atdy16 As Integer
+                    ' Bytes are joined from last to first, so the 64-character string runs from the
+                    ' highest bit down. The first four characters are pixel 15's alpha and the last
+                    ' four are pixel 0's.
+                    Dim at1 As String = bh
+                    Dim at2 As String = bg
+                    Dim at3 As String = bf
+                    Dim at4 As String = be
+                    Dim at5 As String = bd
+                    Dim at6 As String = bc
+                    Dim at7 As String = bb
+                    Dim at8 As String = ba
 
-                ' Bytes are joined from last to first, so the 64-character string runs from the
-                ' highest bit down. The first four characters are pixel 15's alpha and the last
-                ' four are pixel 0's.
-                Dim at1 As String = bh
-                Dim at2 As String = bg
-                Dim at3 As String = bf
-                Dim at4 As String = be
-                Dim at5 As String = bd
-                Dim at6 As String = bc
-                Dim at7 As String = bb
-                Dim at8 As String = ba
+                    Dim alphabytdy As String = CStr(at1) & CStr(at2) & CStr(at3) & CStr(at4) & CStr(at5) & CStr(at6) & CStr(at7) & CStr(at8)
 
-                Dim alphabytdy As String = CStr(at1) & CStr(at2) & CStr(at3) & CStr(at4) & CStr(at5) & CStr(at6) & CStr(at7) & CStr(at8)
+                    ' A 4-bit value times 17 spans 0-255 exactly: 15 gives 255 and 8 gives 136.
+                    atdy1 = CInt(tos(alphabytdy.Substring(0, 4)) * Alpha4byt)
+                    atdy2 = CInt(tos(alphabytdy.Substring(4, 4)) * Alpha4byt)
+                    atdy3 = CInt(tos(alphabytdy.Substring(8, 4)) * Alpha4byt)
+                    atdy4 = CInt(tos(alphabytdy.Substring(12, 4)) * Alpha4byt)
+                    atdy5 = CInt(tos(alphabytdy.Substring(16, 4)) * Alpha4byt)
+                    atdy6 = CInt(tos(alphabytdy.Substring(20, 4)) * Alpha4byt)
+                    atdy7 = CInt(tos(alphabytdy.Substring(24, 4)) * Alpha4byt)
+                    atdy8 = CInt(tos(alphabytdy.Substring(28, 4)) * Alpha4byt)
+                    atdy9 = CInt(tos(alphabytdy.Substring(32, 4)) * Alpha4byt)
+                    atdy10 = CInt(tos(alphabytdy.Substring(36, 4)) * Alpha4byt)
+                    atdy11 = CInt(tos(alphabytdy.Substring(40, 4)) * Alpha4byt)
+                    atdy12 = CInt(tos(alphabytdy.Substring(44, 4)) * Alpha4byt)
+                    atdy13 = CInt(tos(alphabytdy.Substring(48, 4)) * Alpha4byt)
+                    atdy14 = CInt(tos(alphabytdy.Substring(52, 4)) * Alpha4byt)
+                    atdy15 = CInt(tos(alphabytdy.Substring(56, 4)) * Alpha4byt)
+                    atdy16 = CInt(tos(alphabytdy.Substring(60, 4)) * Alpha4byt)
 
-                ' A 4-bit value times 17 spans 0-255 exactly: 15 gives 255 and 8 gives 136.
-                atdy1 = CInt(tos(alphabytdy.Substring(0, 4)) * Alpha4byt)
-                atdy2 = CInt(tos(alphabytdy.Substring(4, 4)) * Alpha4byt)
-                atdy3 = CInt(tos(alphabytdy.Substring(8, 4)) * Alpha4byt)
-                atdy4 = CInt(tos(alphabytdy.Substring(12, 4)) * Alpha4byt)
-                atdy5 = CInt(tos(alphabytdy.Substring(16, 4)) * Alpha4byt)
-                atdy6 = CInt(tos(alphabytdy.Substring(20, 4)) * Alpha4byt)
-                atdy7 = CInt(tos(alphabytdy.Substring(24, 4)) * Alpha4byt)
-                atdy8 = CInt(tos(alphabytdy.Substring(28, 4)) * Alpha4byt)
-                atdy9 = CInt(tos(alphabytdy.Substring(32, 4)) * Alpha4byt)
-                atdy10 = CInt(tos(alphabytdy.Substring(36, 4)) * Alpha4byt)
-                atdy11 = CInt(tos(alphabytdy.Substring(40, 4)) * Alpha4byt)
-                atdy12 = CInt(tos(alphabytdy.Substring(44, 4)) * Alpha4byt)
-                atdy13 = CInt(tos(alphabytdy.Substring(48, 4)) * Alpha4byt)
-                atdy14 = CInt(tos(alphabytdy.Substring(52, 4)) * Alpha4byt)
-                atdy15 = CInt(tos(alphabytdy.Substring(56, 4)) * Alpha4byt)
-                atdy16 = CInt(tos(alphabytdy.Substring(60, 4)) * Alpha4byt)
+                    pixel15 = atdy1
+                    pixel14 = atdy2
+                    pixel13 = atdy3
+                    pixel12 = atdy4
+                    pixel11 = atdy5
+                    pixel10 = atdy6
+                    pixel9 = atdy7
+                    pixel8 = atdy8
+                    pixel7 = atdy9
+                    pixel6 = atdy10
+                    pixel5 = atdy11
+                    pixel4 = atdy12
+                    pixel3 = atdy13
+                    pixel2 = atdy14
+                    pixel1 = atdy15
+                    pixel0 = atdy16
 
-                pixel15 = atdy1
-                pixel14 = atdy2
-                pixel13 = atdy3
-                pixel12 = atdy4
-                pixel11 = atdy5
-                pixel10 = atdy6
-                pixel9 = atdy7
-                pixel8 = atdy8
-                pixel7 = atdy9
-                pixel6 = atdy10
-                pixel5 = atdy11
-                pixel4 = atdy12
-                pixel3 = atdy13
-                pixel2 = atdy14
-                pixel1 = atdy15
-                pixel0 = atdy16
-
-            End If
-
-
-            Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-            Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-            Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-            Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
-
-            Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
-            'Conversion en bytes de la zone couleurs
-            ba1 = otb8(asc2) & otb8(asc1)
-            ba2 = otb8(asc4) & otb8(asc3)
-            ba3 = otb8(asc5)
-            ba4 = otb8(asc6)
-            ba5 = otb8(asc7)
-            ba6 = otb8(asc8)
-
-            ' conversion des zones couleurs (ba1, ba2)
-            Dim Red0 As String = ba1.ToString.Substring(0, 5)
-            Dim Green0 As String = ba1.ToString.Substring(5, 6)
-            Dim Blue0 As String = ba1.ToString.Substring(11, 5)
-            Dim Red1 As String = ba2.ToString.Substring(0, 5)
-            Dim Green1 As String = ba2.ToString.Substring(5, 6)
-            Dim Blue1 As String = ba2.ToString.Substring(11, 5)
-
-            color_0_red = tos(Red0)
-            color_0_green = tos(Green0)
-            color_0_blue = tos(Blue0)
-            color_1_red = tos(Red1)
-            color_1_green = tos(Green1)
-            color_1_blue = tos(Blue1)
-
-            Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
-
-            inc0 = ba3.Substring(6, 2)
-            inc1 = ba3.Substring(4, 2)
-            inc2 = ba3.Substring(2, 2)
-            inc3 = ba3.Substring(0, 2)
-            inc4 = ba4.Substring(6, 2)
-            inc5 = ba4.Substring(4, 2)
-            inc6 = ba4.Substring(2, 2)
-            inc7 = ba4.Substring(0, 2)
-            Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
-            inc8 = ba5.Substring(6, 2)
-            inc9 = ba5.Substring(4, 2)
-            inc10 = ba5.Substring(2, 2)
-            inc11 = ba5.Substring(0, 2)
-            inc12 = ba6.Substring(6, 2)
-            inc13 = ba6.Substring(4, 2)
-            inc14 = ba6.Substring(2, 2)
-            inc15 = ba6.Substring(0, 2)
-
-            Dim R0, G0, B0, R1, G1, B1 As Integer
-            Dim R2, G2, B2, R3, G3, B3 As Integer
-            Dim R4, G4, B4, R5, G5, B5 As Integer
-            Dim R6, G6, B6, R7, G7, B7 As Integer
-            Dim R8, G8, B8, R9, G9, B9 As Integer
-            Dim R10, G10, B10, R11, G11, B11 As Integer
-            Dim R12, G12, B12, R13, G13, B13 As Integer
-            Dim R14, G14, B14, R15, G15, B15 As Integer
-
-            R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
-            G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
-            B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
-            ' Each entry pairs the pixel's explicit alpha with its interpolated colour.
-            tabcolor16.Add(Color.FromArgb(pixel0, R0, G0, B0))
-
-            R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
-            G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
-            B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
-            tabcolor16.Add(Color.FromArgb(pixel1, R1, G1, B1))
-
-            R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
-            G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
-            B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
-            tabcolor16.Add(Color.FromArgb(pixel2, R2, G2, B2))
-
-            R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
-            G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
-            B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
-            tabcolor16.Add(Color.FromArgb(pixel3, R3, G3, B3))
+                End If
 
 
-            R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
-            G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
-            B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
-            tabcolor16.Add(Color.FromArgb(pixel4, R4, G4, B4))
+                Dim asc1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                Dim asc3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc4 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+                Dim asc5 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc6 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc7 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
+                Dim asc8 As Byte = myR.ReadByte  'lit 1 bytes pour le cc
 
-            R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
-            G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
-            B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
-            tabcolor16.Add(Color.FromArgb(pixel5, R5, G5, B5))
+                Dim ba1, ba2, ba3, ba4, ba5, ba6 As String
+                'Conversion en bytes de la zone couleurs
+                ba1 = otb8(asc2) & otb8(asc1)
+                ba2 = otb8(asc4) & otb8(asc3)
+                ba3 = otb8(asc5)
+                ba4 = otb8(asc6)
+                ba5 = otb8(asc7)
+                ba6 = otb8(asc8)
+
+                ' conversion des zones couleurs (ba1, ba2)
+                Dim Red0 As String = ba1.ToString.Substring(0, 5)
+                Dim Green0 As String = ba1.ToString.Substring(5, 6)
+                Dim Blue0 As String = ba1.ToString.Substring(11, 5)
+                Dim Red1 As String = ba2.ToString.Substring(0, 5)
+                Dim Green1 As String = ba2.ToString.Substring(5, 6)
+                Dim Blue1 As String = ba2.ToString.Substring(11, 5)
+
+                color_0_red = tos(Red0)
+                color_0_green = tos(Green0)
+                color_0_blue = tos(Blue0)
+                color_1_red = tos(Red1)
+                color_1_green = tos(Green1)
+                color_1_blue = tos(Blue1)
+
+                Dim inc0, inc1, inc2, inc3, inc4, inc5, inc6, inc7 As String
+
+                inc0 = ba3.Substring(6, 2)
+                inc1 = ba3.Substring(4, 2)
+                inc2 = ba3.Substring(2, 2)
+                inc3 = ba3.Substring(0, 2)
+                inc4 = ba4.Substring(6, 2)
+                inc5 = ba4.Substring(4, 2)
+                inc6 = ba4.Substring(2, 2)
+                inc7 = ba4.Substring(0, 2)
+                Dim inc8, inc9, inc10, inc11, inc12, inc13, inc14, inc15 As String
+                inc8 = ba5.Substring(6, 2)
+                inc9 = ba5.Substring(4, 2)
+                inc10 = ba5.Substring(2, 2)
+                inc11 = ba5.Substring(0, 2)
+                inc12 = ba6.Substring(6, 2)
+                inc13 = ba6.Substring(4, 2)
+                inc14 = ba6.Substring(2, 2)
+                inc15 = ba6.Substring(0, 2)
+
+                Dim R0, G0, B0, R1, G1, B1 As Integer
+                Dim R2, G2, B2, R3, G3, B3 As Integer
+                Dim R4, G4, B4, R5, G5, B5 As Integer
+                Dim R6, G6, B6, R7, G7, B7 As Integer
+                Dim R8, G8, B8, R9, G9, B9 As Integer
+                Dim R10, G10, B10, R11, G11, B11 As Integer
+                Dim R12, G12, B12, R13, G13, B13 As Integer
+                Dim R14, G14, B14, R15, G15, B15 As Integer
+
+                R0 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc0)
+                G0 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc0)
+                B0 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc0)
+                ' Each entry pairs the pixel's explicit alpha with its interpolated colour.
+                tabcolor16.Add(Color.FromArgb(pixel0, R0, G0, B0))
+
+                R1 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc1)
+                G1 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc1)
+                B1 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc1)
+                tabcolor16.Add(Color.FromArgb(pixel1, R1, G1, B1))
+
+                R2 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc2)
+                G2 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc2)
+                B2 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc2)
+                tabcolor16.Add(Color.FromArgb(pixel2, R2, G2, B2))
+
+                R3 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc3)
+                G3 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc3)
+                B3 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc3)
+                tabcolor16.Add(Color.FromArgb(pixel3, R3, G3, B3))
 
 
-            R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
-            G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
-            B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
-            tabcolor16.Add(Color.FromArgb(pixel6, R6, G6, B6))
+                R4 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc4)
+                G4 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc4)
+                B4 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc4)
+                tabcolor16.Add(Color.FromArgb(pixel4, R4, G4, B4))
 
-            R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
-            G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
-            B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
-            tabcolor16.Add(Color.FromArgb(pixel7, R7, G7, B7))
-
-            R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
-            G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
-            B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
-            tabcolor16.Add(Color.FromArgb(pixel8, R8, G8, B8))
-
-            R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
-            G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
-            B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
-            tabcolor16.Add(Color.FromArgb(pixel9, R9, G9, B9))
-
-            R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
-            G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
-            B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
-            tabcolor16.Add(Color.FromArgb(pixel10, R10, G10, B10))
-
-            R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
-            G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
-            B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
-            tabcolor16.Add(Color.FromArgb(pixel11, R11, G11, B11))
+                R5 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc5)
+                G5 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc5)
+                B5 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc5)
+                tabcolor16.Add(Color.FromArgb(pixel5, R5, G5, B5))
 
 
-            R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
-            G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
-            B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
-            tabcolor16.Add(Color.FromArgb(pixel12, R12, G12, B12))
+                R6 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc6)
+                G6 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc6)
+                B6 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc6)
+                tabcolor16.Add(Color.FromArgb(pixel6, R6, G6, B6))
 
-            R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
-            G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
-            B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
-            tabcolor16.Add(Color.FromArgb(pixel13, R13, G13, B13))
+                R7 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc7)
+                G7 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc7)
+                B7 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc7)
+                tabcolor16.Add(Color.FromArgb(pixel7, R7, G7, B7))
+
+                R8 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc8)
+                G8 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc8)
+                B8 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc8)
+                tabcolor16.Add(Color.FromArgb(pixel8, R8, G8, B8))
+
+                R9 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc9)
+                G9 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc9)
+                B9 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc9)
+                tabcolor16.Add(Color.FromArgb(pixel9, R9, G9, B9))
+
+                R10 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc10)
+                G10 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc10)
+                B10 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc10)
+                tabcolor16.Add(Color.FromArgb(pixel10, R10, G10, B10))
+
+                R11 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc11)
+                G11 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc11)
+                B11 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc11)
+                tabcolor16.Add(Color.FromArgb(pixel11, R11, G11, B11))
 
 
-            R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
-            G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
-            B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
-            tabcolor16.Add(Color.FromArgb(pixel14, R14, G14, B14))
+                R12 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc12)
+                G12 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc12)
+                B12 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc12)
+                tabcolor16.Add(Color.FromArgb(pixel12, R12, G12, B12))
 
-            R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
-            G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
-            B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
-            tabcolor16.Add(Color.FromArgb(pixel15, R15, G15, B15))
+                R13 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc13)
+                G13 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc13)
+                B13 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc13)
+                tabcolor16.Add(Color.FromArgb(pixel13, R13, G13, B13))
 
 
-            If generator0 = (BoxWidth / 4) Then
-                generator0 = 0
-                generator1 = generator1 + 1
-            End If
-            If generator1 = Box2 / 4 Then Exit For
+                R14 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc14)
+                G14 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc14)
+                B14 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc14)
+                tabcolor16.Add(Color.FromArgb(pixel14, R14, G14, B14))
 
-            For g2 = 0 To tabcolor16.Count - 1
-                Dim x0 As Integer = 0
-                Dim y0 As Integer = 0
-                If g2 = 0 Then x0 = 0
-                If g2 = 1 Then x0 = 1
-                If g2 = 2 Then x0 = 2
-                If g2 = 3 Then x0 = 3
-                If g2 = 4 Then x0 = 0
-                If g2 = 5 Then x0 = 1
-                If g2 = 6 Then x0 = 2
-                If g2 = 7 Then x0 = 3
-                If g2 = 8 Then x0 = 0
-                If g2 = 9 Then x0 = 1
-                If g2 = 10 Then x0 = 2
-                If g2 = 11 Then x0 = 3
-                If g2 = 12 Then x0 = 0
-                If g2 = 13 Then x0 = 1
-                If g2 = 14 Then x0 = 2
-                If g2 = 15 Then x0 = 3
+                R15 = ColorConversion(Convertion5vers8(color_0_red), Convertion5vers8(color_1_red), inc15)
+                G15 = ColorConversion(Convertion6vers8(color_0_green), Convertion6vers8(color_1_green), inc15)
+                B15 = ColorConversion(Convertion5vers8(color_0_blue), Convertion5vers8(color_1_blue), inc15)
+                tabcolor16.Add(Color.FromArgb(pixel15, R15, G15, B15))
 
-                If g2 > 3 And g2 < 8 Then y0 = 1
-                If g2 > 7 And g2 < 12 Then y0 = 2
-                If g2 > 11 And g2 < 16 Then y0 = 3
 
-                bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+                If generator0 = (BoxWidth / 4) Then
+                    generator0 = 0
+                    generator1 = generator1 + 1
+                End If
+                If generator1 = Box2 / 4 Then Exit For
+
+                For g2 = 0 To tabcolor16.Count - 1
+                    Dim x0 As Integer = 0
+                    Dim y0 As Integer = 0
+                    If g2 = 0 Then x0 = 0
+                    If g2 = 1 Then x0 = 1
+                    If g2 = 2 Then x0 = 2
+                    If g2 = 3 Then x0 = 3
+                    If g2 = 4 Then x0 = 0
+                    If g2 = 5 Then x0 = 1
+                    If g2 = 6 Then x0 = 2
+                    If g2 = 7 Then x0 = 3
+                    If g2 = 8 Then x0 = 0
+                    If g2 = 9 Then x0 = 1
+                    If g2 = 10 Then x0 = 2
+                    If g2 = 11 Then x0 = 3
+                    If g2 = 12 Then x0 = 0
+                    If g2 = 13 Then x0 = 1
+                    If g2 = 14 Then x0 = 2
+                    If g2 = 15 Then x0 = 3
+
+                    If g2 > 3 And g2 < 8 Then y0 = 1
+                    If g2 > 7 And g2 < 12 Then y0 = 2
+                    If g2 > 11 And g2 < 16 Then y0 = 3
+
+                    bmp.SetPixel(x0 + (generator0 * 4), y0 + (generator1 * 4), tabcolor16(g2))
+
+                Next
+                If generator1 = Box2 / 4 Then Exit For
+
+                generator0 = generator0 + 1
 
             Next
-            If generator1 = Box2 / 4 Then Exit For
 
-            generator0 = generator0 + 1
-
-        Next
-
-        m_Bitmat = bmp
-
-        myR.Close()
-        myStream.Close()
+            m_Bitmat = bmp
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
 
 
     End Sub
@@ -1228,68 +1242,69 @@ Module TextureReader
         Dim con As Integer = 0
         Dim Oalpha As Integer
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
+        Try
+            myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
 
-        myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
+            Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
+            Dim Headersize As Integer = Pixelsize - 32
 
-        Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
-        Dim Headersize As Integer = Pixelsize - 32
+            Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
+            Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
+            Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
 
-        Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
-        Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
-        Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
+            Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
+            Dim Box4 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box3 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box6 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box7 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
+            Dim Box8 As Integer = myR.ReadInt16
+            Dim Box9 As Integer = myR.ReadUInt16
+            Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
 
-        Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
-        Dim Box4 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box3 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box6 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box7 As Integer = CInt(ToBigEndian16(myR.ReadInt16))
-        Dim Box8 As Integer = myR.ReadInt16
-        Dim Box9 As Integer = myR.ReadUInt16
-        Dim Box5 As Integer = CInt(ToBigEndian32(myR.ReadInt32))
+            'Mise a jour dans la fenetre
+            TBox1 = Pixelsize
+            TBox2 = BoxWidth
+            TBox3 = Box2
+            TBox4 = Box3
+            TBox7 = Box7
+            TBox8 = Box9
+            TBox5 = Box5
+            TBox6 = YBox1
+            TBox9 = YBox6
 
-        'Mise a jour dans la fenetre
-        TBox1 = Pixelsize
-        TBox2 = BoxWidth
-        TBox3 = Box2
-        TBox4 = Box3
-        TBox7 = Box7
-        TBox8 = Box9
-        TBox5 = Box5
-        TBox6 = YBox1
-        TBox9 = YBox6
-
-        myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
-        Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
-
-
-        For j As Integer = 0 To bmp.Height - 1
-
-            For i As Integer = 0 To bmp.Width - 1
+            myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
+            Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
 
 
-                'Récupération des fonds de fichiers(des couleurs) en mode 4 bytes
-                Oalpha = myR.ReadByte 'lit 1 bytes Alpha 0=invisible; 255=pleinement visible
-                OCol5 = myR.ReadByte 'lit 1 bytes color RGB red
-                Alpha3 = myR.ReadByte 'lit 1 bytes color RGB green
-                con = myR.ReadByte 'lit 1 bytes color RGB blue
+            For j As Integer = 0 To bmp.Height - 1
+
+                For i As Integer = 0 To bmp.Width - 1
 
 
-                ' alpha False forces 255, but the alpha byte is still read, keeping the four-byte
-                ' stride.
-                If alpha Then
-                    bmp.SetPixel(i, j, Color.FromArgb(Oalpha, OCol5, Alpha3, con))
-                Else
-                    bmp.SetPixel(i, j, Color.FromArgb(255, OCol5, Alpha3, con))
-                End If
+                    'Récupération des fonds de fichiers(des couleurs) en mode 4 bytes
+                    Oalpha = myR.ReadByte 'lit 1 bytes Alpha 0=invisible; 255=pleinement visible
+                    OCol5 = myR.ReadByte 'lit 1 bytes color RGB red
+                    Alpha3 = myR.ReadByte 'lit 1 bytes color RGB green
+                    con = myR.ReadByte 'lit 1 bytes color RGB blue
+
+
+                    ' alpha False forces 255, but the alpha byte is still read, keeping the four-byte
+                    ' stride.
+                    If alpha Then
+                        bmp.SetPixel(i, j, Color.FromArgb(Oalpha, OCol5, Alpha3, con))
+                    Else
+                        bmp.SetPixel(i, j, Color.FromArgb(255, OCol5, Alpha3, con))
+                    End If
+                Next
             Next
-        Next
 
-        m_Bitmat = bmp
-
-        myR.Close()
-        myStream.Close()
+            m_Bitmat = bmp
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
 
     End Sub
 
@@ -1304,77 +1319,78 @@ Module TextureReader
         Dim YBox10 As Integer
 
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
+        Try
+            myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
 
-        myStream.Seek(offs, IO.SeekOrigin.Begin) 'positonne sur le pixelsize du fichier
+            Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
+            Dim Headersize As Integer = Pixelsize - 32
 
-        Dim Pixelsize As Integer = CInt(ToBigEndian32(myR.ReadInt32)) ' acquisition de la dimension des pixels
-        Dim Headersize As Integer = Pixelsize - 32
+            Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
+            Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
+            Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
 
-        Dim YBox1 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 1
-        Dim YBox6 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' Inc 6
-        Dim BoxWidth As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' x
+            Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
+            YBox7 = CInt(ToBigEndian32(myR.ReadInt32))
+            YBox8 = CInt(ToBigEndian32(myR.ReadInt32))
+            YBox9 = CInt(ToBigEndian32(myR.ReadInt32))
+            YBox10 = CInt(ToBigEndian32(myR.ReadInt32))
 
-        Dim Box2 As Integer = CInt(ToBigEndian16(myR.ReadInt16)) ' y
-        YBox7 = CInt(ToBigEndian32(myR.ReadInt32))
-        YBox8 = CInt(ToBigEndian32(myR.ReadInt32))
-        YBox9 = CInt(ToBigEndian32(myR.ReadInt32))
-        YBox10 = CInt(ToBigEndian32(myR.ReadInt32))
+            saut = CInt((BoxWidth * Box2) / YBox10)
 
-        saut = CInt((BoxWidth * Box2) / YBox10)
+            'Mise a jour dans la fenetre
+            TBox1 = Pixelsize
+            TBox2 = BoxWidth
+            TBox3 = Box2
+            TBox4 = YBox7
+            TBox7 = YBox8
+            TBox8 = YBox9
+            TBox5 = YBox10
+            TBox6 = YBox1
+            TBox9 = YBox6
 
-        'Mise a jour dans la fenetre
-        TBox1 = Pixelsize
-        TBox2 = BoxWidth
-        TBox3 = Box2
-        TBox4 = YBox7
-        TBox7 = YBox8
-        TBox8 = YBox9
-        TBox5 = YBox10
-        TBox6 = YBox1
-        TBox9 = YBox6
+            Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
 
-        Dim position As Integer = CInt(myStream.Position) ' la position actuelle du stream
+            myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
+            Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
 
-        myStream.Seek(4, IO.SeekOrigin.Current) ' on skip le flag
-        Dim bmp As Bitmap = New Bitmap(BoxWidth, Box2)
+            For j As Integer = 0 To bmp.Height - 1
 
-        For j As Integer = 0 To bmp.Height - 1
-
-            For i As Integer = 0 To bmp.Width - 1
-
-
-                Dim ba1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-                Dim ba2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
-                Dim ba3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
-
-                'Conversion en bytes de la zone couleurs
-                Dim bi As String = otb8(ba1) & otb8(ba2)
-
-                ' conversion de la zone couleurs (ba1, ba2)
-                Dim Red0 As String = bi.ToString.Substring(0, 5)
-                Dim Green0 As String = bi.ToString.Substring(5, 6)
-                Dim Blue0 As String = bi.ToString.Substring(11, 5)
-
-                color_0_red = tos(Red0)
-                color_0_green = tos(Green0)
-                color_0_blue = tos(Blue0)
-
-                Dim red5so8 As Integer = Convertion5vers8(color_0_red)
-                Dim green6so8 As Integer = Convertion6vers8(color_0_green)
-                Dim blue5so8 As Integer = Convertion5vers8(color_0_blue)
-
-                bmp.SetPixel(i, j, Color.FromArgb(red5so8, green6so8, blue5so8))
+                For i As Integer = 0 To bmp.Width - 1
 
 
+                    Dim ba1 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                    Dim ba2 As Byte = myR.ReadByte  'lit 1 bytes pour le C0
+                    Dim ba3 As Byte = myR.ReadByte  'lit 1 bytes pour le C1
+
+                    'Conversion en bytes de la zone couleurs
+                    Dim bi As String = otb8(ba1) & otb8(ba2)
+
+                    ' conversion de la zone couleurs (ba1, ba2)
+                    Dim Red0 As String = bi.ToString.Substring(0, 5)
+                    Dim Green0 As String = bi.ToString.Substring(5, 6)
+                    Dim Blue0 As String = bi.ToString.Substring(11, 5)
+
+                    color_0_red = tos(Red0)
+                    color_0_green = tos(Green0)
+                    color_0_blue = tos(Blue0)
+
+                    Dim red5so8 As Integer = Convertion5vers8(color_0_red)
+                    Dim green6so8 As Integer = Convertion6vers8(color_0_green)
+                    Dim blue5so8 As Integer = Convertion5vers8(color_0_blue)
+
+                    bmp.SetPixel(i, j, Color.FromArgb(red5so8, green6so8, blue5so8))
+
+
+                Next
             Next
-        Next
 
-        m_Bitmat = bmp
-
-        myR.Close()
-        myStream.Close()
+            m_Bitmat = bmp
+        Finally
+            myR.Close()
+            myStream.Close()
+        End Try
 
     End Sub
     'ce qui suit corrige les calculs pour obtenir la bonne plage de valeurs entre 16 et 32 bytes. 07/06/15
@@ -1611,15 +1627,16 @@ Module TextureReader
     ''' Bloc1 and Bloc2 are the widened endpoints of one channel. 00 and 01 return them, 10 weights
     ''' Bloc1 twice and 11 weights Bloc2 twice. With 200 and 50, 10 gives 150 and 11 gives 100. Any
     ''' other string returns 0. Dividing by 3 never leaves exactly .5, so CInt simply rounds to the
-    ''' nearest value.
+    ''' nearest value. In a DXT1 three-colour block (TroisCouleurs) 10 gives the midpoint, 125, and
+    ''' 11 gives 0.
     ''' </summary>
     Private Function ColorConversion(ByVal Bloc1 As Integer, ByVal Bloc2 As Integer, ByVal Inc As String) As Integer
 
         Dim r As Integer
         If Inc = "00" Then r = Bloc1
         If Inc = "01" Then r = Bloc2
-        If Inc = "10" Then r = CInt((Bloc1 * 2 + Bloc2) / 3)
-        If Inc = "11" Then r = CInt((Bloc1 + Bloc2 * 2) / 3)
+        If Inc = "10" Then r = If(TroisCouleurs, CInt((Bloc1 + Bloc2) / 2), CInt((Bloc1 * 2 + Bloc2) / 3))
+        If Inc = "11" Then r = If(TroisCouleurs, 0, CInt((Bloc1 + Bloc2 * 2) / 3))
 
         Return r
     End Function
@@ -1706,7 +1723,7 @@ Module TextureReader
     '
     Private Function TextureFormat(ByVal pat As String, ByVal offst As Integer) As Integer
 
-        Dim myStream0 As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open)
+        Dim myStream0 As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream0)
 
         myStream0.Seek(offst + 4, IO.SeekOrigin.Begin) ' Go to the offset to read the texture format
@@ -1719,7 +1736,7 @@ Module TextureReader
     End Function
     Private Function VerifFile2012(ByVal p1 As String) As Boolean
 
-        Dim myStream As System.IO.FileStream = New System.IO.FileStream(p1, System.IO.FileMode.Open)
+        Dim myStream As System.IO.FileStream = New System.IO.FileStream(p1, System.IO.FileMode.Open, System.IO.FileAccess.Read)
         Dim myR As System.IO.BinaryReader = New System.IO.BinaryReader(myStream)
 
         Dim Ver2012 As Boolean = False

@@ -149,82 +149,82 @@ Module WriteVertices
         sVertices1 = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Indicestemp.rtmp"
         fsIndices = New FileStream(sVertices1, FileMode.Create)
         bwIndices = New BinaryWriter(fsIndices)
+        Try
+            ' Indices are 16-bit, three per triangle. The 20 covers size, count, the eight single
+            ' bytes after them and the four zero bytes written after the data. For example, 10
+            ' triangles give 10 * 3 * 2 + 20 = 80.
+            vBuffSize = TransO_Ind01.Count * 3 * 2 + 20
+            vBuff = BitConverter.GetBytes(vBuffSize)
+            ReverseBytes(vBuff)
 
-        ' Indices are 16-bit, three per triangle. The 20 covers size, count, the eight single
-        ' bytes after them and the four zero bytes written after the data. For example, 10
-        ' triangles give 10 * 3 * 2 + 20 = 80.
-        vBuffSize = TransO_Ind01.Count * 3 * 2 + 20
-        vBuff = BitConverter.GetBytes(vBuffSize)
-        ReverseBytes(vBuff)
+            vNumber = TransO_Ind01.Count * 3
+            vNum = BitConverter.GetBytes(vNumber)
+            ReverseBytes(vNum)
 
-        vNumber = TransO_Ind01.Count * 3
-        vNum = BitConverter.GetBytes(vNumber)
-        ReverseBytes(vNum)
+            Ate1 = &H0
+            Ate2 = &H2
 
-        Ate1 = &H0
-        Ate2 = &H2
-
-        bwIndices.Write(vBuff)
-        bwIndices.Write(vNum)
-        bwIndices.Write(Ate2)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-
-
-        ' Each pass writes two triangles, items Index1 and Index1 + 1; with an odd count the last
-        ' pass writes its one triangle and stops. The bound uses Ind01
-        ' while the items come from TransO_Ind01, so both must be the same length. CShort fails on
-        ' values outside -32768..32767, which limits a mesh written here to 32768 addressable
-        ' vertices.
-        For Index1 = 0 To Ind01.Count - 1 Step 2
-
-            '' 1ere ligne
-            b = BitConverter.GetBytes(CShort(TransO_Ind01.Item(Index1)))
-            ReverseBytes(b)
-
-            c = BitConverter.GetBytes(CShort(TransO_Ind02.Item(Index1)))
-            ReverseBytes(c)
-
-            d = BitConverter.GetBytes(CShort(TransO_Ind03.Item(Index1)))
-            ReverseBytes(d)
-            If Index1 + 1 = Ind01.Count Then bwIndices.Write(b) : bwIndices.Write(c) : bwIndices.Write(d) : Exit For
-
-            '2nd ligne
-            e = BitConverter.GetBytes(CShort(TransO_Ind01.Item(Index1 + 1)))
-            ReverseBytes(e)
-
-            f = BitConverter.GetBytes(CShort(TransO_Ind02.Item(Index1 + 1)))
-            ReverseBytes(f)
-
-            g = BitConverter.GetBytes(CShort(TransO_Ind03.Item(Index1 + 1)))
-            ReverseBytes(g)
-
-            ''Ecriture ligne !
-
-            bwIndices.Write(b)
-            bwIndices.Write(c)
-            bwIndices.Write(d)
-            bwIndices.Write(e)
-            bwIndices.Write(f)
-            bwIndices.Write(g)
+            bwIndices.Write(vBuff)
+            bwIndices.Write(vNum)
+            bwIndices.Write(Ate2)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
 
 
-        Next
+            ' Each pass writes two triangles, items Index1 and Index1 + 1; with an odd count the last
+            ' pass writes its one triangle and stops. The bound uses Ind01
+            ' while the items come from TransO_Ind01, so both must be the same length. CShort fails on
+            ' values outside -32768..32767, which limits a mesh written here to 32768 addressable
+            ' vertices.
+            For Index1 = 0 To Ind01.Count - 1 Step 2
 
-        ' These four zero bytes close the index data and are counted in the + 20.
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
-        bwIndices.Write(Ate1)
+                '' 1ere ligne
+                b = BitConverter.GetBytes(CShort(TransO_Ind01.Item(Index1)))
+                ReverseBytes(b)
+
+                c = BitConverter.GetBytes(CShort(TransO_Ind02.Item(Index1)))
+                ReverseBytes(c)
+
+                d = BitConverter.GetBytes(CShort(TransO_Ind03.Item(Index1)))
+                ReverseBytes(d)
+                If Index1 + 1 = Ind01.Count Then bwIndices.Write(b) : bwIndices.Write(c) : bwIndices.Write(d) : Exit For
+
+                '2nd ligne
+                e = BitConverter.GetBytes(CShort(TransO_Ind01.Item(Index1 + 1)))
+                ReverseBytes(e)
+
+                f = BitConverter.GetBytes(CShort(TransO_Ind02.Item(Index1 + 1)))
+                ReverseBytes(f)
+
+                g = BitConverter.GetBytes(CShort(TransO_Ind03.Item(Index1 + 1)))
+                ReverseBytes(g)
+
+                ''Ecriture ligne !
+
+                bwIndices.Write(b)
+                bwIndices.Write(c)
+                bwIndices.Write(d)
+                bwIndices.Write(e)
+                bwIndices.Write(f)
+                bwIndices.Write(g)
 
 
-        bwIndices.Close()
-        fsIndices.Close()
+            Next
+
+            ' These four zero bytes close the index data and are counted in the + 20.
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+            bwIndices.Write(Ate1)
+        Finally
+            bwIndices.Close()
+            fsIndices.Close()
+        End Try
 
     End Sub
 

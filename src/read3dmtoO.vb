@@ -24,7 +24,12 @@ Module read3dmtoO
 
         '   Read everything and store it in the model object
 
-        fileModel.Read(archive)
+        Dim readOk As Boolean = fileModel.Read(archive)
+        OnUtil.CloseFile(handle)
+        If Not readOk Then
+            MsgBox("  Unable to read file." & vbCrLf)
+            Exit Sub
+        End If
 
         Dim mgver As Integer = fileModel.m_3dm_file_version
         Dim filelength As Integer = fileModel.m_file_length_big
@@ -67,7 +72,12 @@ Module read3dmtoO
         End If
         archive = New OnBinaryFile(IOn.archive_mode.read3dm, handle)
         '   Read everything and store it in the model object
-        fileModel.Read(archive)
+        Dim readOk As Boolean = fileModel.Read(archive)
+        OnUtil.CloseFile(handle)
+        If Not readOk Then
+            MsgBox("  Unable to read file." & vbCrLf)
+            Exit Sub
+        End If
         Dim lecpt1 As Integer = 0
         Dim lecpt2 As Integer = 0
         Dim lecpt3 As Integer = 0

@@ -82,82 +82,85 @@ Public Class tb_xyz
         my_sommet03.Clear()
 
         Dim leStream As FileStream
-        leStream = New FileStream(Adres, FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        leStream = New FileStream(Adres, FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim lebr As BinaryReader = New BinaryReader(leStream)
 
         'obtenir les vertex de la part
-        leStream.Seek(VertOff, SeekOrigin.Begin)
+        Try
+            leStream.Seek(VertOff, SeekOrigin.Begin)
 
-        Dim x As Single
-        Dim y As Single
-        Dim z As Single
+            Dim x As Single
+            Dim y As Single
+            Dim z As Single
 
-        For i As Integer = 0 To (VertNb - 1)
-            x = lebr.ReadSingle
-            y = lebr.ReadSingle
-            z = lebr.ReadSingle
+            For i As Integer = 0 To (VertNb - 1)
+                x = lebr.ReadSingle
+                y = lebr.ReadSingle
+                z = lebr.ReadSingle
 
-            ' Coordinates are kept divided by 100.
-            my_tabx.Add(x / 100.0F)
-            my_taby.Add(y / 100.0F)
-            my_tabz.Add(z / 100.0F)
+                ' Coordinates are kept divided by 100.
+                my_tabx.Add(x / 100.0F)
+                my_taby.Add(y / 100.0F)
+                my_tabz.Add(z / 100.0F)
 
-            ' NFormat is the vertex stride in bytes, with x, y and z as little-endian singles in
-            ' the first 12. A stride of 32 skips 20 bytes.
-            leStream.Seek((NFormat - 12), SeekOrigin.Current)
-        Next
+                ' NFormat is the vertex stride in bytes, with x, y and z as little-endian singles in
+                ' the first 12. A stride of 32 skips 20 bytes.
+                leStream.Seek((NFormat - 12), SeekOrigin.Current)
+            Next
 
-        leStream.Seek(IndOff, SeekOrigin.Begin)
+            leStream.Seek(IndOff, SeekOrigin.Begin)
 
-        ' IndNb counts 16-bit indices: offset 1000 with 300 indices ends at 1600.
-        Dim borneMax As Integer = (IndOff + (IndNb * 2))
+            ' IndNb counts 16-bit indices: offset 1000 with 300 indices ends at 1600.
+            Dim borneMax As Integer = (IndOff + (IndNb * 2))
 
-        Dim d As Int16
-        Dim z1 As Int16
-        Dim z2 As Int16
-        Dim z3 As Int16
-        Dim valeur As Integer
-        Dim positionZ3 As Integer
+            Dim d As Int16
+            Dim z1 As Int16
+            Dim z2 As Int16
+            Dim z3 As Int16
+            Dim valeur As Integer
+            Dim positionZ3 As Integer
 
-        ' Each pass reads a, b, c, d, keeps (c, b, a) and (b, c, d), then rewinds to c so the next
-        ' pass starts two indices later. Four indices give two triangles.
-        While borneMax <> CInt(leStream.Position)
-            z1 = lebr.ReadInt16
-            valeur = CInt(leStream.Position)
-            ' The end is checked after every read, so the loop stops exactly at borneMax.
-            If borneMax = valeur Then Exit While
-            z2 = lebr.ReadInt16
-            positionZ3 = CInt(leStream.Position)
-            If borneMax = positionZ3 Then Exit While
-            z3 = lebr.ReadInt16
+            ' Each pass reads a, b, c, d, keeps (c, b, a) and (b, c, d), then rewinds to c so the next
+            ' pass starts two indices later. Four indices give two triangles.
+            While borneMax <> CInt(leStream.Position)
+                z1 = lebr.ReadInt16
+                valeur = CInt(leStream.Position)
+                ' The end is checked after every read, so the loop stops exactly at borneMax.
+                If borneMax = valeur Then Exit While
+                z2 = lebr.ReadInt16
+                positionZ3 = CInt(leStream.Position)
+                If borneMax = positionZ3 Then Exit While
+                z3 = lebr.ReadInt16
 
-            ' Drops triangles with an index below 0, above IndNb or repeated.
-            If (z1 > -1 And z2 > -1 And z3 > -1) AndAlso (z1 <= IndNb And z2 <= IndNb And z3 <= IndNb) AndAlso (z1 <> z2 AndAlso z2 <> z3 AndAlso z3 <> z1) Then
+                ' Drops triangles with an index below 0, past the last of the VertNb vertices or
+                ' repeated.
+                If (z1 > -1 And z2 > -1 And z3 > -1) AndAlso (z1 < VertNb And z2 < VertNb And z3 < VertNb) AndAlso (z1 <> z2 AndAlso z2 <> z3 AndAlso z3 <> z1) Then
 
-                my_sommet01.Add(z3)
-                my_sommet02.Add(z2)
-                my_sommet03.Add(z1)
+                    my_sommet01.Add(z3)
+                    my_sommet02.Add(z2)
+                    my_sommet03.Add(z1)
 
-            End If
+                End If
 
-            valeur = CInt(leStream.Position)
+                valeur = CInt(leStream.Position)
 
-            If borneMax = valeur Then Exit While
+                If borneMax = valeur Then Exit While
 
-            d = lebr.ReadInt16
-            If d > -1 AndAlso d <= IndNb AndAlso d <> z2 AndAlso z2 <> z3 AndAlso z3 <> d Then
+                d = lebr.ReadInt16
+                If (d > -1 And z2 > -1 And z3 > -1) AndAlso (d < VertNb And z2 < VertNb And z3 < VertNb) AndAlso d <> z2 AndAlso z2 <> z3 AndAlso z3 <> d Then
 
-                my_sommet01.Add(z2)
-                my_sommet02.Add(z3)
-                my_sommet03.Add(d)
+                    my_sommet01.Add(z2)
+                    my_sommet02.Add(z3)
+                    my_sommet03.Add(d)
 
-            End If
-            leStream.Seek(positionZ3, SeekOrigin.Begin)
+                End If
+                leStream.Seek(positionZ3, SeekOrigin.Begin)
 
-        End While
-
-        lebr.Close()
-        leStream.Close()
+            End While
+        Finally
+            lebr.Close()
+            leStream.Close()
+        End Try
 
     End Sub
 

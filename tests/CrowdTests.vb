@@ -127,6 +127,10 @@ Public Class CrowdTests
                        Ui.Click(Ui.Form.Controls.Find("Button" & n, True)(0))
                        Assert.Equal(orientations(n - 3), BitConverter.ToSingle(Field(p, 1, 14), 0))
                    Next
+                   ' With no orientation picked, Button22 changes nothing.
+                   Ui.Form.CBox_orian.SelectedIndex = -1
+                   Ui.Click(Ui.Form.Button22)
+                   Assert.Equal(65.0F, BitConverter.ToSingle(Field(p, 1, 14), 0))
                    Ui.Form.CBox_orian.SelectedItem = "-45"
                    Ui.Click(Ui.Form.Button22)
                    Ui.Form.TkBar1.Value = 60

@@ -68,7 +68,11 @@ Public Class EditTests
         Ui.Run(Sub() Ui.Form.Chk1.SelectedIndex = 0)
         Ui.Run(Sub()
                    Mode(Ui.Form.ViewPartToolStripMenuItem)
-                   View.RightDrag(1000, 2000, 1000, 2000)
+                   ' A drag up and to the left of its press point selects A.
+                   Dim a As Point = View.Pixel(1000, 2000)
+                   View.Mouse("MouseDown", MouseButtons.Right, a + New Size(5, 5))
+                   View.Mouse("MouseMove", MouseButtons.Right, a - New Size(5, 5))
+                   View.Mouse("MouseUp", MouseButtons.Right, a - New Size(5, 5))
                    Press(500, Ui.Form.Bnt_droite)
                    ' A moved from (1000, 2000) to (1500, 2000); its two edges go with it.
                    Assert.Equal(Color.Red.ToArgb, Shown(1500, 2000))
@@ -94,6 +98,18 @@ Public Class EditTests
                End Sub)
         Assert.Equal({Save}, Ui.Messages.ToArray())
         Assert.Equal({1000, -1000, -2000, 0, 3500, 2000, 2000}, Floats("reldata.rx3", f.At("Part")(0) - 32, 7, True))
+        ' The view switched off with the point still selected: an Alt+left drag has nothing to move.
+        Ui.Run(Sub()
+                   Ui.Click(Ui.Form.ViewRelDataLinesToolStripMenuItem)
+                   View.HoldAlt(True)
+                   Try
+                       View.Mouse("MouseDown", MouseButtons.Left, View.Pixel(3500, 2000))
+                       View.Mouse("MouseMove", MouseButtons.Left, View.Pixel(3000, 2000))
+                       View.Mouse("MouseUp", MouseButtons.Left, View.Pixel(3000, 2000))
+                   Finally
+                       View.HoldAlt(False)
+                   End Try
+               End Sub)
     End Sub
 
     <Fact>
@@ -109,6 +125,24 @@ Public Class EditTests
                End Sub)
         Assert.Equal({Save}, Ui.Messages.ToArray())
         Assert.Equal({2000, 500, -1000, -3000, 0, 2500}, Floats("lights.rx3", f.At("Lights")(0) + 4, 3, True).Concat(Floats("lights.rx3", f.At("Lights")(1) + 4, 3, True)).ToArray())
+        ' A light entry of another size than 32 keeps its place, marked at the origin and not
+        ' written; the light after it is moved and saved.
+        Dim g As New Rx3File
+        g.AddLight(2000, 500, -1000, 48)
+        g.AddLight(-3000, 0, 3000)
+        g.Save(Path.Combine(Ui.Work, "lights48.rx3"))
+        Dim before As Byte() = File.ReadAllBytes(Path.Combine(Ui.Work, "lights48.rx3"))
+        View.Open("lights48.rx3")
+        Ui.Run(Sub()
+                   Mode(Ui.Form.ViewLigthSpotsToolStripMenuItem)
+                   Assert.Equal({Color.Orange.ToArgb, Color.Orange.ToArgb, Color.Empty.ToArgb}, {Shown(0, 0), Shown(-3000, 3000), Shown(2000, -1000)})
+                   View.RightDrag(-3000, 3000, -3000, 3000)
+                   Press(500, Ui.Form.Bnt_Bas)
+                   Ui.Click(Ui.Form.FileToolStripMenuItem)
+               End Sub)
+        Dim after As Byte() = File.ReadAllBytes(Path.Combine(Ui.Work, "lights48.rx3"))
+        Assert.Equal(before.Skip(g.At("Lights")(0)).Take(48), after.Skip(g.At("Lights")(0)).Take(48))
+        Assert.Equal({-3000, 0, 2500}, Floats("lights48.rx3", g.At("Lights")(1) + 4, 3, True))
     End Sub
 
     <Fact>

@@ -7,12 +7,12 @@ Imports System.Xml
 Public Class GlaresTests
     ''' <summary>
     ''' The entries are the children of particleEffect; every brace group of a tag's vCenter is one
-    ''' point.
+    ''' point, the entry's own tag included.
     ''' </summary>
     Private Shared Function GlaresFile(ByVal name As String) As String
         Dim p As String = Path.Combine(Ui.Work, name)
         File.WriteAllText(p, "<?xml version=""1.0""?><glares><particleEffect>" &
-            "<mirror1><emitter vCenter=""{1000, 20, 1000} {2000, 30, 1000}"" size=""4"" /><emitter vCenter=""{-1000, 40, -2000}"" /></mirror1>" &
+            "<mirror1 vCenter=""{3000, 10, 3000}""><emitter vCenter=""{1000, 20, 1000} {2000, 30, 1000}"" size=""4"" /><emitter vCenter=""{-1000, 40, -2000}"" /></mirror1>" &
             "<mirror2><emitter vCenter=""{5, 6, 7}"" /></mirror2>" &
             "</particleEffect></glares>")
         Return p
@@ -66,7 +66,7 @@ Public Class GlaresTests
                    Ui.Form.lst_bound.SelectedIndex = 0
                End Sub)
         Ui.Run(Sub()
-                   Assert.Equal(Enumerable.Repeat(Color.Yellow.ToArgb(), 3), {View.Drawn(1000, 1000), View.Drawn(2000, 1000), View.Drawn(-1000, -2000)}.Select(Function(c) c.ToArgb()))
+                   Assert.Equal(Enumerable.Repeat(Color.Yellow.ToArgb(), 4), {View.Drawn(3000, 3000), View.Drawn(1000, 1000), View.Drawn(2000, 1000), View.Drawn(-1000, -2000)}.Select(Function(c) c.ToArgb()))
                    View.RightDrag(1000, 1000, 2000, 1000)
                    Ui.Form.NumUpD1.Value = 100
                    Ui.Click(Ui.Form.Bnt_droite)
@@ -76,6 +76,7 @@ Public Class GlaresTests
                End Sub)
         Dim doc As New XmlDocument
         doc.Load(p)
+        Assert.Equal("{3000.00000000,10.00000,3000.00000000}", doc.GetElementsByTagName("mirror1")(0).Attributes("vCenter").Value)
         Dim tags As XmlNodeList = doc.GetElementsByTagName("emitter")
         Assert.Equal("{1100.00000000,20.00000,1000.00000000} {2100.00000000,30.00000,1000.00000000}", tags(0).Attributes("vCenter").Value)
         Assert.Equal("4", tags(0).Attributes("size").Value)

@@ -57,6 +57,10 @@ Public Class OpenRx3Tests
         Open("old.rx3")
         Assert.Equal({"It's not a 2012 rx3 file"}, Ui.Messages.ToArray())
         Ui.Run(Sub() Assert.Equal(0, Ui.Form.Chk1.Items.Count))
+        ' Close then copies nothing over the file opened before.
+        Dim good As Byte() = File.ReadAllBytes(Path.Combine(Ui.Work, "good.rx3"))
+        Ui.Run(Sub() Ui.Click(Ui.Form.CloseToolStripMenuItem))
+        Assert.Equal(good, File.ReadAllBytes(Path.Combine(Ui.Work, "good.rx3")))
     End Sub
 
     <Fact>

@@ -69,6 +69,16 @@ Friend Module View
         GetType(Control).GetMethod("On" & kind, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ui.Form.Pnl1, New Object() {New MouseEventArgs(button, 1, p.X, p.Y, delta)})
     End Sub
 
+    ''' <summary>
+    ''' Holds Alt down or lets it go, as Control.ModifierKeys reads it under Mono's X11 driver: the
+    ''' VK_MENU entry of the driver's key state table.
+    ''' </summary>
+    Public Sub HoldAlt(ByVal held As Boolean)
+        Dim keyboard As Object = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim table As Byte() = CType(keyboard.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(keyboard), Byte())
+        table(&H12) = If(held, CByte(&H80), CByte(0))
+    End Sub
+
     ''' <summary>A right-drag on the panel over the box between two projected points.</summary>
     Public Sub RightDrag(ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
         Dim a As Point = Pixel(x1, y1), b As Point = Pixel(x2, y2)

@@ -17,6 +17,7 @@ Public Class Rhino3dmTests
             roof.TextureCoordinates.Add(0, 0) : roof.TextureCoordinates.Add(1, 0) : roof.TextureCoordinates.Add(1, 1) : roof.TextureCoordinates.Add(0, 1)
             roof.Faces.AddFace(0, 1, 2) : roof.Faces.AddFace(0, 2, 3)
             f.Objects.AddMesh(roof, New Rhino.DocObjects.ObjectAttributes With {.LayerIndex = 1})
+            f.Objects.AddPoint(New Point3d(7, 7, 7), New Rhino.DocObjects.ObjectAttributes With {.LayerIndex = 1})
             Assert.True(f.Write(p, 4))
         End Using
 
@@ -25,16 +26,17 @@ Public Class Rhino3dmTests
         Ui.Run(Sub()
                    With Ui.Form
                        Assert.Equal(p, .TSSLabel15.Text)
-                       Assert.Equal({"0", "2", "0", "0", "2"}, { .TextBox29.Text, .TextBox32.Text, .TextBox38.Text, .TextBox39.Text, .TextBox40.Text})
+                       Assert.Equal({"0", "2", "0", "0", "3"}, { .TextBox29.Text, .TextBox32.Text, .TextBox38.Text, .TextBox39.Text, .TextBox40.Text})
                        Assert.Equal("4", .TextBox41.Text)
                        Assert.Equal(New FileInfo(p).Length.ToString, .TextBox42.Text)
                        Assert.Equal({"Ground", "Roof"}, .Lsb_3dmlayer.Items.Cast(Of String)())
                        .Lsb_3dmlayer.SelectedIndex = 1
-                       ' Vertices are listed turned half a turn about z, times 100, with v reversed.
+                       ' Vertices are listed turned half a turn about z, times 100, with v reversed;
+                       ' the point on the layer is counted, not listed.
                        Assert.Equal({"0 ; 1 ; 2", "0 ; 2 ; 3"}, .Lsb_3dmind.Items.Cast(Of String)())
                        Assert.Equal("-400.000000 ; -200.000000 ; 300.000000 ; 1.000000 ; 1.000000", .Lsb_3dm.Items(1))
                        Assert.Equal(4, .Lsb_3dm.Items.Count)
-                       Assert.Equal({"4", "2", "2", "0", "1"}, { .TextBox43.Text, .TextBox44.Text, .TextBox45.Text, .TextBox46.Text, .TextBox47.Text})
+                       Assert.Equal({"4", "2", "2", "0", "2"}, { .TextBox43.Text, .TextBox44.Text, .TextBox45.Text, .TextBox46.Text, .TextBox47.Text})
                    End With
                End Sub)
     End Sub

@@ -19,7 +19,7 @@
 '''   vertex block: BE length | BE vertex count | BE bytes per vertex | 01 00 00 00 | vertices,
 '''     little-endian: x y z, then for 32 a colour FF FF FF FF and four zero floats, for 28 four
 '''     zero floats.
-'''   light (32 bytes): 0 | x y z | three zero floats | 0.
+'''   light (32 bytes unless said): 0 | x y z | three zero floats | 0, zeros after.
 '''   collision group: 0 | 0 | 8 zero bytes | name, NUL | 0 | 0 | 0 | BE triangle count | 0; per
 '''     triangle (64 bytes): three corners of x y z and 4 zero bytes, then 16 zero bytes.
 '''   render block (one per part): 0 | BE 2 | 8 zero bytes | "partN" NUL | "diffuseTexture" NUL |
@@ -124,10 +124,11 @@ Public Class Rx3File
         Return n
     End Function
 
-    ''' <summary>Adds a light at x y z.</summary>
-    Public Sub AddLight(ByVal x As Single, ByVal y As Single, ByVal z As Single)
+    ''' <summary>Adds a light at x y z, its block size bytes long (zeros after the first 32).</summary>
+    Public Sub AddLight(ByVal x As Single, ByVal y As Single, ByVal z As Single, Optional ByVal size As Integer = 32)
         Dim l As New MemoryStream
         Put(l, 0) : PutF(l, x, y, z, 0, 0, 0) : Put(l, 0)
+        l.SetLength(size)
         Lights.Add(l.ToArray())
     End Sub
 

@@ -55,9 +55,11 @@ Public Class TextureTests
     <Fact>
     Public Sub ViewDecodesTheTextureWithItsHeaderAndMipmapHeaders()
         Dim f As Rx3File = Stadium("view.rx3", True, 16, 3)
-        ' The first block of the DXT1 texture from red to blue, its first row indices 0, 1, 2, 3.
+        ' The first block of the DXT1 texture from red to blue, its first row indices 0, 1, 2, 3;
+        ' the second from blue to red (three-colour mode), the same indices.
         Dim bytes As Byte() = File.ReadAllBytes(Path.Combine(Ui.Work, "view.rx3"))
         Array.Copy(New Byte() {0, &HF8, &H1F, 0, &HE4}, 0, bytes, f.At("Textures")(1) + 32, 5)
+        Array.Copy(New Byte() {&H1F, 0, 0, &HF8, &HE4}, 0, bytes, f.At("Textures")(1) + 40, 5)
         File.WriteAllBytes(Path.Combine(Ui.Work, "view.rx3"), bytes)
         OpenAndSelect("view.rx3")
         Ui.Run(Sub()
@@ -71,6 +73,9 @@ Public Class TextureTests
                    Assert.Equal(New Size(8, 8), b.Size)
                    Assert.Equal({Color.FromArgb(254, 0, 0), Color.FromArgb(0, 0, 254), Color.FromArgb(169, 0, 85), Color.FromArgb(85, 0, 169), Color.FromArgb(254, 0, 0)},
                                 {b.GetPixel(0, 0), b.GetPixel(1, 0), b.GetPixel(2, 0), b.GetPixel(3, 0), b.GetPixel(5, 6)})
+                   ' Blue, red, their midpoint, black.
+                   Assert.Equal({Color.FromArgb(0, 0, 254), Color.FromArgb(254, 0, 0), Color.FromArgb(127, 0, 127), Color.FromArgb(0, 0, 0)},
+                                {b.GetPixel(4, 0), b.GetPixel(5, 0), b.GetPixel(6, 0), b.GetPixel(7, 0)})
                    ' Mipmap 1 (4x4): pitch 8, one block row, 8 bytes.
                    w.Lsb_mmh.SelectedIndex = 1
                    Assert.Equal({"8", "1", "8", "0"}, {w.Txtb06.Text, w.Txtb07.Text, w.Txtb08.Text, w.Txtb09.Text})
