@@ -9,58 +9,61 @@ Module BDataString
     Public MDataString As New List(Of String)
 
     Public Sub BDataStringAnalyse(ByVal Adres As String, ByVal Ofset As Integer)
-        Dim MStreamReader As FileStream = New FileStream(path:=Adres, mode:=FileMode.Open, access:=FileAccess.ReadWrite, share:=FileShare.ReadWrite)
+        Dim MStreamReader As FileStream = New FileStream(path:=Adres, mode:=FileMode.Open, access:=FileAccess.Read, share:=FileShare.ReadWrite)
         Dim MBinaryReader As New BinaryReader(MStreamReader)
-        MStreamReader.Seek(Ofset, SeekOrigin.Begin)
-        Dim Inc1, Inc2 As Integer
+        Try
+            MStreamReader.Seek(Ofset, SeekOrigin.Begin)
+            Dim Inc1, Inc2 As Integer
 
-        '//On lis les OFSET
-        Dim ListCharCount As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
-        ' This count includes the first string, so the loop below reads count minus one more
-        ' entries. A count of 1 or less reads only the first string.
-        Dim ListCharCount2 As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
-
-
-        ' Skips 12 header bytes before the first string's length.
-        MStreamReader.Seek(12, SeekOrigin.Current)
-        ' Only the first length is a big-endian 32-bit value. Later lengths are single bytes.
-        Dim SizeOfString As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
-        '//On lis ici notre "String 1"
-        Dim MString As New StringBuilder
-        ' Reads length minus one bytes. For example, a length of 5 gives 4 characters.
-        For Inc1 = 0 To (SizeOfString - 2)
-            Dim tByte As Byte = MBinaryReader.ReadByte
-            Dim tChar As Char = Convert.ToChar(tByte)
-            MString.Append(tChar)
-
-        Next
-        '//on saute les vérificateur (tester) 
-        MStreamReader.Seek(8, SeekOrigin.Current)
-        MDataString.Add(MString.ToString)
+            '//On lis les OFSET
+            Dim ListCharCount As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
+            ' This count includes the first string, so the loop below reads count minus one more
+            ' entries. A count of 1 or less reads only the first string.
+            Dim ListCharCount2 As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
 
 
-        '//On lis maintenant le reste
-        For Inc2 = 0 To (ListCharCount2 - 2)
-            Dim MString2 As StringBuilder
-            MString2 = New StringBuilder
-
-            ' A one-byte length caps these strings at 254 characters.
-            Dim SizeOfString2 As Integer = MBinaryReader.ReadByte
-            For Inc1 = 0 To (SizeOfString2 - 2)
+            ' Skips 12 header bytes before the first string's length.
+            MStreamReader.Seek(12, SeekOrigin.Current)
+            ' Only the first length is a big-endian 32-bit value. Later lengths are single bytes.
+            Dim SizeOfString As Integer = CInt(ToBigEndian32(MBinaryReader.ReadInt32))
+            '//On lis ici notre "String 1"
+            Dim MString As New StringBuilder
+            ' Reads length minus one bytes. For example, a length of 5 gives 4 characters.
+            For Inc1 = 0 To (SizeOfString - 2)
                 Dim tByte As Byte = MBinaryReader.ReadByte
                 Dim tChar As Char = Convert.ToChar(tByte)
-                MString2.Append(tChar)
+                MString.Append(tChar)
+
             Next
-            MDataString.Add(MString2.ToString)
-            '//on saute les vérificateurs (tester) 
+            '//on saute les vérificateur (tester) 
             MStreamReader.Seek(8, SeekOrigin.Current)
-            MString2.Remove(0, MString2.Length)
-        Next
+            MDataString.Add(MString.ToString)
 
 
-        MString.Remove(0, MString.Length)
-        MBinaryReader.Close()
-        MStreamReader.Close()
+            '//On lis maintenant le reste
+            For Inc2 = 0 To (ListCharCount2 - 2)
+                Dim MString2 As StringBuilder
+                MString2 = New StringBuilder
+
+                ' A one-byte length caps these strings at 254 characters.
+                Dim SizeOfString2 As Integer = MBinaryReader.ReadByte
+                For Inc1 = 0 To (SizeOfString2 - 2)
+                    Dim tByte As Byte = MBinaryReader.ReadByte
+                    Dim tChar As Char = Convert.ToChar(tByte)
+                    MString2.Append(tChar)
+                Next
+                MDataString.Add(MString2.ToString)
+                '//on saute les vérificateurs (tester) 
+                MStreamReader.Seek(8, SeekOrigin.Current)
+                MString2.Remove(0, MString2.Length)
+            Next
+
+
+            MString.Remove(0, MString.Length)
+        Finally
+            MBinaryReader.Close()
+            MStreamReader.Close()
+        End Try
     End Sub
 
     '//Fonction servant a inverser l'ordre d'un table de byte... les bytes END deviennent LITTLE 

@@ -10,34 +10,37 @@ Module BRelationData
         BRelationOffsetPart.Clear()
         Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
         Dim oBinaryreader As New IO.BinaryReader(myFile)
-        Dim IdBRelData, typeCode, CodeVersionFlag, Nombre, PosId, IdTarget As Integer
-        ' Keys of BRelData are absolute file offsets of relation blocks. Only blocks whose version
-        ' flag is 1 add entries.
-        For IdBRelData = 0 To Rw4Xb2Reader.BRelData.Count - 1
-            Dim KeysPos As Integer = Rw4Xb2Reader.BRelData.GetKey(IdBRelData)
-            myFile.Seek(KeysPos, System.IO.SeekOrigin.Begin)
-            typeCode = ToBigEndian32(oBinaryreader.ReadInt32)
-            CodeVersionFlag = ToBigEndian32(oBinaryreader.ReadInt32)
-            ' The block header is type, flag, 104 skipped bytes, entry count, then 36 skipped
-            ' bytes before the entries.
-            myFile.Seek(104, System.IO.SeekOrigin.Current)
-            Nombre = ToBigEndian32(oBinaryreader.ReadInt32)
-            myFile.Seek(36, System.IO.SeekOrigin.Current)
-            'bloc(1)  
-            If CodeVersionFlag = 1 Then
-                For IndloopBloc1 As Integer = 0 To Nombre - 1
-                    PosId = myFile.Position
-                    IdTarget = ToBigEndian32(oBinaryreader.ReadInt32)
-                    Dim RelationCode As Integer = ToBigEndian32(oBinaryreader.ReadInt32)
-                    ' A target id seen twice makes SortedList.Add throw, which stops the scan.
-                    BRelationDataPart.Add(IdTarget, RelationCode)
-                    BRelationOffsetPart.Add(IdTarget, PosId)
-                    myFile.Seek(32, System.IO.SeekOrigin.Current)
-                Next
-            End If
-        Next
-        oBinaryreader.Close()
-        myFile.Close()
+        Try
+            Dim IdBRelData, typeCode, CodeVersionFlag, Nombre, PosId, IdTarget As Integer
+            ' Keys of BRelData are absolute file offsets of relation blocks. Only blocks whose version
+            ' flag is 1 add entries.
+            For IdBRelData = 0 To Rw4Xb2Reader.BRelData.Count - 1
+                Dim KeysPos As Integer = Rw4Xb2Reader.BRelData.GetKey(IdBRelData)
+                myFile.Seek(KeysPos, System.IO.SeekOrigin.Begin)
+                typeCode = ToBigEndian32(oBinaryreader.ReadInt32)
+                CodeVersionFlag = ToBigEndian32(oBinaryreader.ReadInt32)
+                ' The block header is type, flag, 104 skipped bytes, entry count, then 36 skipped
+                ' bytes before the entries.
+                myFile.Seek(104, System.IO.SeekOrigin.Current)
+                Nombre = ToBigEndian32(oBinaryreader.ReadInt32)
+                myFile.Seek(36, System.IO.SeekOrigin.Current)
+                'bloc(1)  
+                If CodeVersionFlag = 1 Then
+                    For IndloopBloc1 As Integer = 0 To Nombre - 1
+                        PosId = myFile.Position
+                        IdTarget = ToBigEndian32(oBinaryreader.ReadInt32)
+                        Dim RelationCode As Integer = ToBigEndian32(oBinaryreader.ReadInt32)
+                        ' A target id seen twice makes SortedList.Add throw, which stops the scan.
+                        BRelationDataPart.Add(IdTarget, RelationCode)
+                        BRelationOffsetPart.Add(IdTarget, PosId)
+                        myFile.Seek(32, System.IO.SeekOrigin.Current)
+                    Next
+                End If
+            Next
+        Finally
+            oBinaryreader.Close()
+            myFile.Close()
+        End Try
     End Sub
     Private Function ReverseBytes(ByVal inArray() As Byte) As Byte()
         Dim ByteTemp As Byte

@@ -61,7 +61,7 @@ Partial Public Class Form1
         With SFDial1
             .Filter = "trx files|*.trx|all files|*.*"
             .FilterIndex = 1
-            .DefaultExt = ("rtx")
+            .DefaultExt = ("trx")
             .AddExtension = True
             .Title = "Save part"
         End With

@@ -314,7 +314,7 @@ Partial Public Class Form1
 
         Else
 
-            MessageBox.Show("error import", "Error file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.RtlReading, False)
+            MessageBox.Show("error import", "Error file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
         End If
 
         'suppression des fichiers temporaires
@@ -516,6 +516,7 @@ Partial Public Class Form1
         'import d'un texture dxt5 512 x 512
         Dim size As Integer
         Dim ind As Integer
+        Dim picked As Boolean
         ' TSSLabel16 holds the selected part, which is also the position reselected in Chk1 after
         ' the reload.
         If TSSLabel16.Text <> "" Then
@@ -528,6 +529,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb08.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             ' The header must say DXT5 and both dimensions must be exactly 512.
                             ' Any other file is skipped without a message.
@@ -548,6 +550,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb09.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
                             'verification taille etc ...
 
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
@@ -560,9 +563,9 @@ Partial Public Class Form1
 
                     End If
                 End If
-                ' The reload runs even when the dialog was cancelled or the file was rejected
-                ' above.
-                Rechargerlefichier(TSSLabel16.Text)
+                ' The reload runs even when the file was rejected above, but not when the dialog was
+                ' cancelled.
+                If picked Then Rechargerlefichier(TSSLabel16.Text)
             Catch ex As Exception
                 MsgBox("Error texture Dxt5 512x512" + vbCrLf + ex.Message)
             End Try

@@ -45,6 +45,8 @@ Module ImportationOPart
 
         Catch excep As Exception
             MsgBox("Error writing VMemp1" & vbCrLf & excep.Message)
+            vfs.Close()
+            txvfs.Close()
             tiw.Close()
             ti.Close()
             vbev = Nothing
@@ -72,6 +74,8 @@ Module ImportationOPart
 
         Catch excep As Exception
             MsgBox("Error writing VMemp3" & vbCrLf & excep.Message)
+            vfs.Close()
+            txvfs.Close()
             tiw.Close()
             ti.Close()
             vbevc = Nothing
@@ -97,6 +101,8 @@ Module ImportationOPart
             vbeva = Nothing
         Catch excep As Exception
             MsgBox("Error writing VMemp2" & vbCrLf & excep.Message)
+            vfs.Close()
+            txvfs.Close()
             tiw.Close()
             ti.Close()
             vbeva = Nothing

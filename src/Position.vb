@@ -10,15 +10,18 @@ Module Position
         Dim bw As New BinaryReader(m_streamori)
         Dim m_streamdes As New FileStream(System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SW12\postion.tmp", FileMode.Create)
         Dim bwdes As New BinaryWriter(m_streamdes)
-        Dim byteread As Byte
-        m_streamori.Seek(off, SeekOrigin.Begin)
-        For my_comp = 0 To longueur - 1
-            byteread = bw.ReadByte
-            bwdes.Write(byteread)
-        Next
-        bw.Close()
-        bwdes.Close()
-        m_streamori.Close()
+        Try
+            Dim byteread As Byte
+            m_streamori.Seek(off, SeekOrigin.Begin)
+            For my_comp = 0 To longueur - 1
+                byteread = bw.ReadByte
+                bwdes.Write(byteread)
+            Next
+        Finally
+            bw.Close()
+            bwdes.Close()
+            m_streamori.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -32,15 +35,18 @@ Module Position
         m_streamdes.Seek(offdes, SeekOrigin.Begin)
         m_streamoriTMP.Seek(0, SeekOrigin.Begin)
         Dim bwdes As New BinaryWriter(m_streamdes)
-        Dim byteread As Byte
-        For my_comp = 0 To longueurori - 1
-            byteread = bwTMP.ReadByte
-            bwdes.Write(byteread)
-        Next
-        bwdes.Close()
-        bwTMP.Close()
-        m_streamdes.Close()
-        m_streamoriTMP.Close()
+        Try
+            Dim byteread As Byte
+            For my_comp = 0 To longueurori - 1
+                byteread = bwTMP.ReadByte
+                bwdes.Write(byteread)
+            Next
+        Finally
+            bwdes.Close()
+            bwTMP.Close()
+            m_streamdes.Close()
+            m_streamoriTMP.Close()
+        End Try
     End Sub
 
 

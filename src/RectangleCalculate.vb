@@ -15,5 +15,6 @@ Module RectangleCalculate
         tpoint(0).X = m_Pf.X / 100 * t1
         tpoint(0).Y = m_Pf.Y / 100 * t1
         g.TransformPoints(CoordinateSpace.World, CoordinateSpace.Device, tpoint)
+        g.Dispose()
     End Sub
 End Module

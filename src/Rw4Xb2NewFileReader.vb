@@ -47,118 +47,120 @@ Module Rw4Xb2NewFileReader
         Dim leStream As FileStream
         Dim lebr As BinaryReader
 
-        ' ReadWrite access is requested although only reads follow, so a read-only file fails to
-        ' open here.
-        leStream = New FileStream(Adres, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        ' Only reads follow, so read access is enough and a read-only file opens too.
+        leStream = New FileStream(Adres, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
         lebr = New BinaryReader(leStream)
-        leStream.Seek(0, SeekOrigin.Begin)
+        Try
+            leStream.Seek(0, SeekOrigin.Begin)
 
-        ' The signature is compared as read, little-endian, unlike the fields after it.
-        nfRX3b = lebr.ReadInt32
+            ' The signature is compared as read, little-endian, unlike the fields after it.
+            nfRX3b = lebr.ReadInt32
 
-        ' On any other signature the lists stay empty, and the other nf fields and both offsets
-        ' keep the values of the previous file.
-        If nfRX3b = 1647532114 Then ' RX3b => 1647532114  =1179735366
-            ' Read only to advance four bytes; the value is not used.
-            Dim x As Int32 = ToBigEndian32(lebr.ReadInt32) '01 00 01 00 
-            ' ToBigEndian32 returns an unsigned value in a Long. A field of 2^31 or more does not
-            ' fit the Int32 and raises an OverflowException.
-            nfLongueurFichierHorsBalises = ToBigEndian32(lebr.ReadInt32)
-            nfNombreBalises = ToBigEndian32(lebr.ReadInt32)
+            ' On any other signature the lists stay empty, and the other nf fields and both offsets
+            ' keep the values of the previous file.
+            If nfRX3b = 1647532114 Then ' RX3b => 1647532114  =1179735366
+                ' Read only to advance four bytes; the value is not used.
+                Dim x As Int32 = ToBigEndian32(lebr.ReadInt32) '01 00 01 00 
+                ' ToBigEndian32 returns an unsigned value in a Long. A field of 2^31 or more does not
+                ' fit the Int32 and raises an OverflowException.
+                nfLongueurFichierHorsBalises = ToBigEndian32(lebr.ReadInt32)
+                nfNombreBalises = ToBigEndian32(lebr.ReadInt32)
 
-            'XX XX XX XX [XX ....]
-            leStream.Seek(4, SeekOrigin.Current) 'oF XX XX [....]
+                'XX XX XX XX [XX ....]
+                leStream.Seek(4, SeekOrigin.Current) 'oF XX XX [....]
 
-            ' Header layout: signature, x, length and count at bytes 0 to 15, four skipped,
-            ' textures offset at 20, sixteen skipped, indices offset at 40, four skipped, so the
-            ' table starts at byte 48.
-            nfOffsetTextures = ToBigEndian32(lebr.ReadInt32) 'oF XX [....]
-            leStream.Seek(16, SeekOrigin.Current)
-            nfOffsetIndices = ToBigEndian32(lebr.ReadInt32)
+                ' Header layout: signature, x, length and count at bytes 0 to 15, four skipped,
+                ' textures offset at 20, sixteen skipped, indices offset at 40, four skipped, so the
+                ' table starts at byte 48.
+                nfOffsetTextures = ToBigEndian32(lebr.ReadInt32) 'oF XX [....]
+                leStream.Seek(16, SeekOrigin.Current)
+                nfOffsetIndices = ToBigEndian32(lebr.ReadInt32)
 
-            leStream.Seek(4, SeekOrigin.Current)
-
-
-            Dim Lebalb As Int32 'Lecture de la balise
-            Dim ContenuX As Int32
-            Dim LgBalisesX As Int32
-
-            ' Runs nfNombreBalises - 2 times; with a count of 2 or less no entry is read.
-            For j As Int32 = 0 To (nfNombreBalises - 3) ' -3 car possibilité de 4
-                ' Each entry is 16 bytes: tag, key, value, then four bytes skipped at the end of
-                ' the loop. The tag is compared in file byte order, not swapped.
-                Lebalb = lebr.ReadInt32
-
-                Select Case Lebalb
-                    Case -631239814
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        ' The key is the first field after the tag and the value the second; the
-                        ' same key twice under one tag throws ArgumentException.
-                        BnfTextures.Add(LgBalisesX, ContenuX)
-
-                    Case -258768446
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfTypeString.Add(LgBalisesX, ContenuX)
-
-                    Case -1298228404
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfDataString.Add(LgBalisesX, ContenuX)
-
-                    Case -193439744
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfIndices.Add(LgBalisesX, ContenuX)
-
-                    Case -1585817600
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfVertices.Add(LgBalisesX, ContenuX)
-
-                    Case -2139583020
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfIUnknown.Add(LgBalisesX, ContenuX)
-
-                    Case -497231320
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfIProjecteurs.Add(LgBalisesX, ContenuX)
-
-                    Case 355957241
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfCollisions.Add(LgBalisesX, ContenuX)
-
-                    Case 1490639623
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfRender.Add(LgBalisesX, ContenuX)
-
-                    Case -327146370
-                        'obtenir la longueur  x
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfRelData.Add(LgBalisesX, ContenuX)
-
-                    Case -721435891
-                        LgBalisesX = ToBigEndian32(lebr.ReadInt32)
-                        ContenuX = ToBigEndian32(lebr.ReadInt32)
-                        BnfPartTechnique.Add(LgBalisesX, ContenuX)
-
-                    Case Else
-                        MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.RtlReading)
-                End Select
-
-                ' Skips the fourth field of the entry, which is never read.
                 leStream.Seek(4, SeekOrigin.Current)
-            Next 
 
-        End If
-        lebr.Close()
-        leStream.Close()
+
+                Dim Lebalb As Int32 'Lecture de la balise
+                Dim ContenuX As Int32
+                Dim LgBalisesX As Int32
+
+                ' Runs nfNombreBalises - 2 times; with a count of 2 or less no entry is read.
+                For j As Int32 = 0 To (nfNombreBalises - 3) ' -3 car possibilité de 4
+                    ' Each entry is 16 bytes: tag, key, value, then four bytes skipped at the end of
+                    ' the loop. The tag is compared in file byte order, not swapped.
+                    Lebalb = lebr.ReadInt32
+
+                    Select Case Lebalb
+                        Case -631239814
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            ' The key is the first field after the tag and the value the second; the
+                            ' same key twice under one tag throws ArgumentException.
+                            BnfTextures.Add(LgBalisesX, ContenuX)
+
+                        Case -258768446
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfTypeString.Add(LgBalisesX, ContenuX)
+
+                        Case -1298228404
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfDataString.Add(LgBalisesX, ContenuX)
+
+                        Case -193439744
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIndices.Add(LgBalisesX, ContenuX)
+
+                        Case -1585817600
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfVertices.Add(LgBalisesX, ContenuX)
+
+                        Case -2139583020
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIUnknown.Add(LgBalisesX, ContenuX)
+
+                        Case -497231320
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIProjecteurs.Add(LgBalisesX, ContenuX)
+
+                        Case 355957241
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfCollisions.Add(LgBalisesX, ContenuX)
+
+                        Case 1490639623
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfRender.Add(LgBalisesX, ContenuX)
+
+                        Case -327146370
+                            'obtenir la longueur  x
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfRelData.Add(LgBalisesX, ContenuX)
+
+                        Case -721435891
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            BnfPartTechnique.Add(LgBalisesX, ContenuX)
+
+                        Case Else
+                            MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    End Select
+
+                    ' Skips the fourth field of the entry, which is never read.
+                    leStream.Seek(4, SeekOrigin.Current)
+                Next 
+
+            End If
+        Finally
+            lebr.Close()
+            leStream.Close()
+        End Try
 
     End Sub
 

@@ -14,33 +14,35 @@ Module SavePart
         Dim fs As New FileStream(lePathDest, FileMode.Create)
         Dim w As New BinaryWriter(fs)
 
-        ' Output layout, little-endian: format, numeroPart, vertexLength, vertex bytes, indLength,
-        ' index bytes. Lengths are byte counts, so 240 and 60 give a 316-byte file.
-        w.Write(format)
-        w.Write(numeroPart)
-        w.Write(vertexLength)
+        Try
+            ' Output layout, little-endian: format, numeroPart, vertexLength, vertex bytes, indLength,
+            ' index bytes. Lengths are byte counts, so 240 and 60 give a 316-byte file.
+            w.Write(format)
+            w.Write(numeroPart)
+            w.Write(vertexLength)
 
-        fsorig.Seek(vertexOf, SeekOrigin.Begin)
+            fsorig.Seek(vertexOf, SeekOrigin.Begin)
 
-        Dim vertex As Byte
-        For i As Int32 = 0 To (vertexLength - 1)
-            vertex = br.ReadByte
-            w.Write(vertex)
-        Next
+            Dim vertex As Byte
+            For i As Int32 = 0 To (vertexLength - 1)
+                vertex = br.ReadByte
+                w.Write(vertex)
+            Next
 
-        w.Write(indLength)
-        fsorig.Seek(indOf, SeekOrigin.Begin)
+            w.Write(indLength)
+            fsorig.Seek(indOf, SeekOrigin.Begin)
 
-        Dim ind As Byte
-        For i As Int32 = 0 To (indLength - 1)
-            ind = br.ReadByte
-            w.Write(ind)
-        Next
-
-        br.Close()
-        fsorig.Close()
-        w.Close()
-        fs.Close()
+            Dim ind As Byte
+            For i As Int32 = 0 To (indLength - 1)
+                ind = br.ReadByte
+                w.Write(ind)
+            Next
+        Finally
+            br.Close()
+            fsorig.Close()
+            w.Close()
+            fs.Close()
+        End Try
 
     End Sub
 
@@ -53,64 +55,69 @@ Module SavePart
         Dim fsorig As New FileStream(lePathorig, FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
         Dim br As New BinaryReader(fsorig)
 
-        Dim mydocumentspath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
-        Dim myImportTXTFile As String
-        Dim fs As FileStream
-        Dim w As BinaryWriter
+        Try
+            Dim mydocumentspath = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+            Dim myImportTXTFile As String
+            Dim fs As FileStream
+            Dim w As BinaryWriter
 
-        myImportTXTFile = mydocumentspath + "\SW12\Verticestemp.rtmp"
-        fs = New FileStream(myImportTXTFile, FileMode.Create)
-        w = New BinaryWriter(fs)
+            myImportTXTFile = mydocumentspath + "\SW12\Verticestemp.rtmp"
+            fs = New FileStream(myImportTXTFile, FileMode.Create)
+            w = New BinaryWriter(fs)
 
-        Dim myindice As String
-        Dim fsind As FileStream
-        Dim windice As BinaryWriter
+            Dim myindice As String
+            Dim fsind As FileStream
+            Dim windice As BinaryWriter
 
-        myindice = mydocumentspath + "\SW12\Indicestemp.rtmp"
-        fsind = New FileStream(myindice, FileMode.Create)
-        windice = New BinaryWriter(fsind)
+            myindice = mydocumentspath + "\SW12\Indicestemp.rtmp"
+            fsind = New FileStream(myindice, FileMode.Create)
+            windice = New BinaryWriter(fsind)
 
-        fsorig.Seek(0, SeekOrigin.Begin)
+            Try
+                fsorig.Seek(0, SeekOrigin.Begin)
 
-        Dim formatSelect As Int32 = br.ReadInt32
-        ' Holds numeroPart as written by saveToTrx; it is not used.
-        Dim version As Int32 = br.ReadInt32
+                Dim formatSelect As Int32 = br.ReadInt32
+                ' Holds numeroPart as written by saveToTrx; it is not used.
+                Dim version As Int32 = br.ReadInt32
 
-        ' Both temp files already exist here, so a format mismatch leaves them empty.
-        If formatSelect = format Then ' partie vertice 
+                ' Both temp files already exist here, so a format mismatch leaves them empty.
+                If formatSelect = format Then ' partie vertice 
 
-            Dim vertexLength As Int32 = br.ReadInt32
+                    Dim vertexLength As Int32 = br.ReadInt32
 
-            Dim vertex As Byte
-            For i As Int32 = 0 To (vertexLength - 1)
-                vertex = br.ReadByte
-                w.Write(vertex)
-            Next
+                    Dim vertex As Byte
+                    For i As Int32 = 0 To (vertexLength - 1)
+                        vertex = br.ReadByte
+                        w.Write(vertex)
+                    Next
 
-            Dim indLength As Int32 = br.ReadInt32
-            Dim ind As Byte
-            For i As Int32 = 0 To (indLength - 1)
-                ind = br.ReadByte
-                windice.Write(ind)
-            Next
+                    Dim indLength As Int32 = br.ReadInt32
+                    Dim ind As Byte
+                    For i As Int32 = 0 To (indLength - 1)
+                        ind = br.ReadByte
+                        windice.Write(ind)
+                    Next
 
-        Else
-            MsgBox("Imcompatible format")
+                Else
+                    MsgBox("Imcompatible format")
+                    br.Close()
+                    fsorig.Close()
+                    w.Close()
+                    windice.Close()
+                    fsind.Close()
+                    fs.Close()
+                    Return False
+                End If
+            Finally
+                w.Close()
+                windice.Close()
+                fsind.Close()
+                fs.Close()
+            End Try
+        Finally
             br.Close()
             fsorig.Close()
-            w.Close()
-            windice.Close()
-            fsind.Close()
-            fs.Close()
-            Return False
-        End If
-
-        br.Close()
-        fsorig.Close()
-        w.Close()
-        windice.Close()
-        fsind.Close()
-        fs.Close()
+        End Try
         Return True
 
     End Function

@@ -152,257 +152,262 @@ Public Class VerticeReader
 	Public Sub InitTabV(Adres As String,Vfset As Integer,version as Integer)
 		Dim VFile As New FileStream(Adres,FileMode.Open,FileAccess.ReadWrite,FileShare.ReadWrite)
 		Dim VReader As New BinaryReader(VFile)		
-		VFile.Seek(Vfset,SeekOrigin.Begin)
+		Try
+			VFile.Seek(Vfset,SeekOrigin.Begin)
 		
-		Dim ColorFormat,j,Vcount,VGlobalCount As Integer
-		Dim X,Y,Z,g As Single
-		Dim tu1,tv1,tu2,tv2 As Single
+			Dim ColorFormat,j,Vcount,VGlobalCount As Integer
+			Dim X,Y,Z,g As Single
+			Dim tu1,tv1,tu2,tv2 As Single
 		
-		Select Case version
-			Case  2011
-				Dim X_Tab,Y_Tab,Z_Tab As Single
-				Dim u5,u6 As Integer
+			Select Case version
+				Case  2011
+					Dim X_Tab,Y_Tab,Z_Tab As Single
+					Dim u5,u6 As Integer
 		
+					VGlobalCount = ToBigEndian32(VReader.ReadInt32)
+					Vcount = ToBigEndian32(VReader.ReadInt32)
+					Lenght_data = ToBigEndian32(VReader.ReadInt32)
+					VFile.Seek(4,SeekOrigin.Current)
+		
+					' Each stride is four bytes per field: 40 holds ten fields, 32 eight, 28 seven, 24
+					' six, 20 five and 16 four. A stride not listed reads no vertices.
+					Select Case Lenght_data
+						Case 40
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								ColorFormat = ToBigEndian32(VReader.ReadInt32)
+								u5 = ToBigEndian32(VReader.ReadInt32)
+								u6 = ToBigEndian32(VReader.ReadInt32)
+								tu1 = convBISingle(VReader.ReadInt32)
+								tv1 = convBISingle(VReader.ReadInt32)
+								tu2 = convBISingle(VReader.ReadInt32)
+								tv2 = convBISingle(VReader.ReadInt32)
+						
+								' Only this 2011 layout divides coordinates by 100, so 250.0 becomes
+								' 2.5; the other 2011 layouts keep raw values.
+								my_tabx.Add(X_Tab/100)
+								my_taby.Add(Y_Tab/100)
+								my_tabz.Add(Z_Tab/100)
+								' Colours are filled only by the 40, 32 and 24 layouts, misc only by
+								' 40, tu2/tv2 only by 40, 32 and 28, and quad only by 16. Lists
+								' therefore differ in length from the vertex lists.
+								my_color.Add(ColorFormat)
+								my_misc1.Add(u5)
+								my_misc2.Add(u6)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							next
+						Case 32
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								tu1 = convBISingle(VReader.ReadInt32)
+								tv1 = convBISingle(VReader.ReadInt32)
+								ColorFormat = ToBigEndian32(VReader.ReadInt32)
+								tu2 = convBISingle(VReader.ReadInt32)
+								tv2 = convBISingle(VReader.ReadInt32)
+						
+								my_tabx.Add(X_Tab)
+								my_taby.Add(Y_Tab)
+								my_tabz.Add(Z_Tab)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_color.Add(ColorFormat)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							next
+						Case 28
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								tu1 = convBISingle(VReader.ReadInt32)
+								tv1 = convBISingle(VReader.ReadInt32)
+								tu2 = convBISingle(VReader.ReadInt32)
+								tv2 = convBISingle(VReader.ReadInt32)
+						
+								my_tabx.Add(X_Tab)
+								my_taby.Add(Y_Tab)
+								my_tabz.Add(Z_Tab)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							next
+						Case 20
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								tu1 = convBISingle(VReader.ReadInt32)
+								tv1 =  convBISingle(VReader.ReadInt32)
+						
+								my_tabx.Add(X_Tab)
+								my_taby.Add(Y_Tab)
+								my_tabz.Add(Z_Tab)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+							next
+						Case 24
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								ColorFormat = ToBigEndian32(VReader.ReadInt32)
+								tu1 = convBISingle(VReader.ReadInt32)
+								tv1 = convBISingle(VReader.ReadInt32)
+						
+								my_tabx.Add(X_Tab)
+								my_taby.Add(Y_Tab)
+								my_tabz.Add(Z_Tab)
+								my_color.Add(ColorFormat)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+							next
+						Case 16
+							For i As Integer=0 To Vcount-1
+								X_Tab = convBISingle(VReader.ReadInt32)
+								Y_Tab = convBISingle(VReader.ReadInt32)
+								Z_Tab = convBISingle(VReader.ReadInt32)
+								g = convBISingle(VReader.ReadInt32)
+
+								my_tabx.Add(X_Tab)
+								my_taby.Add(Y_Tab)
+								my_tabz.Add(Z_Tab)
+								my_quad.Add(g)
+							next
+					End Select
+					VReader.Close()
+					VFile.Close()
+			Case 2012
 				VGlobalCount = ToBigEndian32(VReader.ReadInt32)
 				Vcount = ToBigEndian32(VReader.ReadInt32)
 				Lenght_data = ToBigEndian32(VReader.ReadInt32)
 				VFile.Seek(4,SeekOrigin.Current)
-		
-				' Each stride is four bytes per field: 40 holds ten fields, 32 eight, 28 seven, 24
-				' six, 20 five and 16 four. A stride not listed reads no vertices.
+			
 				Select Case Lenght_data
-					Case 40
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							ColorFormat = ToBigEndian32(VReader.ReadInt32)
-							u5 = ToBigEndian32(VReader.ReadInt32)
-							u6 = ToBigEndian32(VReader.ReadInt32)
-							tu1 = convBISingle(VReader.ReadInt32)
-							tv1 = convBISingle(VReader.ReadInt32)
-							tu2 = convBISingle(VReader.ReadInt32)
-							tv2 = convBISingle(VReader.ReadInt32)
-						
-							' Only this 2011 layout divides coordinates by 100, so 250.0 becomes
-							' 2.5; the other 2011 layouts keep raw values.
-							my_tabx.Add(X_Tab/100)
-							my_taby.Add(Y_Tab/100)
-							my_tabz.Add(Z_Tab/100)
-							' Colours are filled only by the 40, 32 and 24 layouts, misc only by
-							' 40, tu2/tv2 only by 40, 32 and 28, and quad only by 16. Lists
-							' therefore differ in length from the vertex lists.
-							my_color.Add(ColorFormat)
-							my_misc1.Add(u5)
-							my_misc2.Add(u6)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						next
-					Case 32
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							tu1 = convBISingle(VReader.ReadInt32)
-							tv1 = convBISingle(VReader.ReadInt32)
-							ColorFormat = ToBigEndian32(VReader.ReadInt32)
-							tu2 = convBISingle(VReader.ReadInt32)
-							tv2 = convBISingle(VReader.ReadInt32)
-						
-							my_tabx.Add(X_Tab)
-							my_taby.Add(Y_Tab)
-							my_tabz.Add(Z_Tab)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_color.Add(ColorFormat)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						next
-					Case 28
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							tu1 = convBISingle(VReader.ReadInt32)
-							tv1 = convBISingle(VReader.ReadInt32)
-							tu2 = convBISingle(VReader.ReadInt32)
-							tv2 = convBISingle(VReader.ReadInt32)
-						
-							my_tabx.Add(X_Tab)
-							my_taby.Add(Y_Tab)
-							my_tabz.Add(Z_Tab)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						next
-					Case 20
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							tu1 = convBISingle(VReader.ReadInt32)
-							tv1 =  convBISingle(VReader.ReadInt32)
-						
-							my_tabx.Add(X_Tab)
-							my_taby.Add(Y_Tab)
-							my_tabz.Add(Z_Tab)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-						next
-					Case 24
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							ColorFormat = ToBigEndian32(VReader.ReadInt32)
-							tu1 = convBISingle(VReader.ReadInt32)
-							tv1 = convBISingle(VReader.ReadInt32)
-						
-							my_tabx.Add(X_Tab)
-							my_taby.Add(Y_Tab)
-							my_tabz.Add(Z_Tab)
-							my_color.Add(ColorFormat)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-						next
-					Case 16
-						For i As Integer=0 To Vcount-1
-							X_Tab = convBISingle(VReader.ReadInt32)
-							Y_Tab = convBISingle(VReader.ReadInt32)
-							Z_Tab = convBISingle(VReader.ReadInt32)
-							g = convBISingle(VReader.ReadInt32)
+						Case 40
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								ColorFormat = VReader.ReadInt32()
+								j = VReader.ReadInt32()
+								Dim misc As Integer = VReader.ReadInt32()
+								tu1 = VReader.ReadSingle()
+								tv1 = VReader.ReadSingle()
+								tu2 = VReader.ReadSingle()
+								tv2 = VReader.ReadSingle()
+							
+							
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_color.Add(ColorFormat)
+								my_misc1.Add(j)
+								my_misc2.Add(misc)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							Next
+						Case 32
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								ColorFormat = VReader.ReadInt32()
+								tu1 = VReader.ReadSingle()
+								tv1 = VReader.ReadSingle()
+								tu2 = VReader.ReadSingle()
+								tv2 = VReader.ReadSingle()
 
-							my_tabx.Add(X_Tab)
-							my_taby.Add(Y_Tab)
-							my_tabz.Add(Z_Tab)
-							my_quad.Add(g)
-						next
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_color.Add(ColorFormat)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							next
+						Case 28
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								tu1 = VReader.ReadSingle()
+								tv1 = VReader.ReadSingle()
+								tu2 = VReader.ReadSingle()
+								tv2 = VReader.ReadSingle()
+
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+								my_tu2.Add(tu2)
+								my_tv2.Add(tv2)
+							next
+						Case 20
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								tu1 = VReader.ReadSingle()
+								tv1 = VReader.ReadSingle()
+
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+							next
+						Case 24
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								tu1 = VReader.ReadSingle()
+								tv1 = VReader.ReadSingle()
+								' In the 2012 24-byte layout the colour follows tv, while in 2011 it
+								' precedes tu.
+								ColorFormat = VReader.ReadInt32()
+
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_color.Add(ColorFormat)
+								my_tu.Add(tu1)
+								my_tv.Add(tv1)
+							next
+						Case 16
+							For i As Integer=0 To Vcount-1
+								X = VReader.ReadSingle()
+								Y = VReader.ReadSingle()
+								Z = VReader.ReadSingle()
+								' This integer is converted to Single by value, so 3 becomes 3.0; the
+								' 2011 branch instead reads the same four bytes as float bits.
+								g = VReader.ReadInt32()
+
+								my_tabx.Add(X/100)
+								my_taby.Add(Y/100)
+								my_tabz.Add(Z/100)
+								my_quad.Add(g)
+							next
 				End Select
 				VReader.Close()
 				VFile.Close()
-		Case 2012
-			VGlobalCount = ToBigEndian32(VReader.ReadInt32)
-			Vcount = ToBigEndian32(VReader.ReadInt32)
-			Lenght_data = ToBigEndian32(VReader.ReadInt32)
-			VFile.Seek(4,SeekOrigin.Current)
-			
-			Select Case Lenght_data
-					Case 40
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							ColorFormat = VReader.ReadInt32()
-							j = VReader.ReadInt32()
-							Dim misc As Integer = VReader.ReadInt32()
-							tu1 = VReader.ReadSingle()
-							tv1 = VReader.ReadSingle()
-							tu2 = VReader.ReadSingle()
-							tv2 = VReader.ReadSingle()
-							
-							
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_color.Add(ColorFormat)
-							my_misc1.Add(j)
-							my_misc2.Add(misc)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						Next
-					Case 32
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							ColorFormat = VReader.ReadInt32()
-							tu1 = VReader.ReadSingle()
-							tv1 = VReader.ReadSingle()
-							tu2 = VReader.ReadSingle()
-							tv2 = VReader.ReadSingle()
-
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_color.Add(ColorFormat)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						next
-					Case 28
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							tu1 = VReader.ReadSingle()
-							tv1 = VReader.ReadSingle()
-							tu2 = VReader.ReadSingle()
-							tv2 = VReader.ReadSingle()
-
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-							my_tu2.Add(tu2)
-							my_tv2.Add(tv2)
-						next
-					Case 20
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							tu1 = VReader.ReadSingle()
-							tv1 = VReader.ReadSingle()
-
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-						next
-					Case 24
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							tu1 = VReader.ReadSingle()
-							tv1 = VReader.ReadSingle()
-							' In the 2012 24-byte layout the colour follows tv, while in 2011 it
-							' precedes tu.
-							ColorFormat = VReader.ReadInt32()
-
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_color.Add(ColorFormat)
-							my_tu.Add(tu1)
-							my_tv.Add(tv1)
-						next
-					Case 16
-						For i As Integer=0 To Vcount-1
-							X = VReader.ReadSingle()
-							Y = VReader.ReadSingle()
-							Z = VReader.ReadSingle()
-							' This integer is converted to Single by value, so 3 becomes 3.0; the
-							' 2011 branch instead reads the same four bytes as float bits.
-							g = VReader.ReadInt32()
-
-							my_tabx.Add(X/100)
-							my_taby.Add(Y/100)
-							my_tabz.Add(Z/100)
-							my_quad.Add(g)
-						next
 			End Select
+		Finally
 			VReader.Close()
 			VFile.Close()
-		End Select
+		End Try
 	End Sub
 	
 

@@ -17,161 +17,163 @@ Module WriteData
         Dim mys As New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim vr As BinaryReader = New BinaryReader(mys)
         Dim vw As BinaryWriter = New BinaryWriter(mys)
-        Dim BXmin(), BYmin(), BZmin(), BXmax(), BYmax(), BZmax() As Byte
+        Try
+            Dim BXmin(), BYmin(), BZmin(), BXmax(), BYmax(), BZmax() As Byte
 
-        If dataline = True Then
+            If dataline = True Then
 
-            Dim Longli As List(Of String) = New List(Of String)
-            Dim Longli1 As List(Of String) = New List(Of String)
+                Dim Longli As List(Of String) = New List(Of String)
+                Dim Longli1 As List(Of String) = New List(Of String)
 
-            ' Key 0 holds the minimum corner and key 1 the maximum corner. With fewer than two
-            ' entries, GetKey throws.
-            Dim Sy As String = Vectors(Vectors.GetKey(0))
-            Longli = Stringtolist(Sy)
+                ' Key 0 holds the minimum corner and key 1 the maximum corner. With fewer than two
+                ' entries, GetKey throws.
+                Dim Sy As String = Vectors(Vectors.GetKey(0))
+                Longli = Stringtolist(Sy)
 
-            ' The string is converted to Single with the current culture. A token that is not a
-            ' number throws InvalidCastException.
-            Dim min_x As Single = Longli(0)
-            Dim min_y As Single = Longli(1)
-            Dim min_z As Single = Longli(2)
+                ' The string is converted to Single with the current culture. A token that is not a
+                ' number throws InvalidCastException.
+                Dim min_x As Single = Longli(0)
+                Dim min_y As Single = Longli(1)
+                Dim min_z As Single = Longli(2)
 
-            Dim mySy1 As String = Vectors(Vectors.GetKey(1))
-            Longli1 = Stringtolist(mySy1)
+                Dim mySy1 As String = Vectors(Vectors.GetKey(1))
+                Longli1 = Stringtolist(mySy1)
 
-            Dim max_x As Single = Longli1(0)
-            Dim max_y As Single = Longli1(1)
-            Dim max_z As Single = Longli1(2)
+                Dim max_x As Single = Longli1(0)
+                Dim max_y As Single = Longli1(1)
+                Dim max_z As Single = Longli1(2)
 
-            ' Floats are stored big-endian in the file, so each BitConverter result is reversed in
-            ' place before it is written.
-            BXmin = BitConverter.GetBytes(min_x)
-            ReverseBytes(BXmin)
-            BYmin = BitConverter.GetBytes(min_y)
-            ReverseBytes(BYmin)
-            BZmin = BitConverter.GetBytes(min_z)
-            ReverseBytes(BZmin)
-            BXmax = BitConverter.GetBytes(max_x)
-            ReverseBytes(BXmax)
-            BYmax = BitConverter.GetBytes(max_y)
-            ReverseBytes(BYmax)
-            BZmax = BitConverter.GetBytes(max_z)
-            ReverseBytes(BZmax)
+                ' Floats are stored big-endian in the file, so each BitConverter result is reversed in
+                ' place before it is written.
+                BXmin = BitConverter.GetBytes(min_x)
+                ReverseBytes(BXmin)
+                BYmin = BitConverter.GetBytes(min_y)
+                ReverseBytes(BYmin)
+                BZmin = BitConverter.GetBytes(min_z)
+                ReverseBytes(BZmin)
+                BXmax = BitConverter.GetBytes(max_x)
+                ReverseBytes(BXmax)
+                BYmax = BitConverter.GetBytes(max_y)
+                ReverseBytes(BYmax)
+                BZmax = BitConverter.GetBytes(max_z)
+                ReverseBytes(BZmax)
 
 
-            Dim Boffset As Integer = Rw4Xb2Reader.BRelData(Part)
-            ' The box starts 32 bytes before Part. It holds the min corner (12 bytes), a skipped
-            ' 4-byte field, then the max corner (12 bytes).
-            mys.Seek(Part - 32, SeekOrigin.Begin)
-            vw.Write(BXmin)
-            vw.Write(BYmin)
-            vw.Write(BZmin)
-            ' The 4-byte field between the two corners keeps its current value.
-            mys.Seek(4, SeekOrigin.Current)
-            vw.Write(BXmax)
-            vw.Write(BYmax)
-            vw.Write(BZmax)
+                Dim Boffset As Integer = Rw4Xb2Reader.BRelData(Part)
+                ' The box starts 32 bytes before Part. It holds the min corner (12 bytes), a skipped
+                ' 4-byte field, then the max corner (12 bytes).
+                mys.Seek(Part - 32, SeekOrigin.Begin)
+                vw.Write(BXmin)
+                vw.Write(BYmin)
+                vw.Write(BZmin)
+                ' The 4-byte field between the two corners keeps its current value.
+                mys.Seek(4, SeekOrigin.Current)
+                vw.Write(BXmax)
+                vw.Write(BYmax)
+                vw.Write(BZmax)
 
-        End If
+            End If
 
-        If position = True Then
+            If position = True Then
 
-            ' Entry i of BIProjecteurs is paired with entry i of Vectors, so both must list the
-            ' lights in the same order.
-            For i As Integer = 0 To Rw4Xb2Reader.BIProjecteurs.Count - 1
+                ' Entry i of BIProjecteurs is paired with entry i of Vectors, so both must list the
+                ' lights in the same order.
+                For i As Integer = 0 To Rw4Xb2Reader.BIProjecteurs.Count - 1
 
-                Dim offset As Integer = Rw4Xb2Reader.BIProjecteurs.GetKey(i)
-                Dim format As Integer = Rw4Xb2Reader.BIProjecteurs(offset)
-                ' The position follows a 4-byte field at the start of the record.
-                mys.Seek(offset + 4, SeekOrigin.Begin)
+                    Dim offset As Integer = Rw4Xb2Reader.BIProjecteurs.GetKey(i)
+                    Dim format As Integer = Rw4Xb2Reader.BIProjecteurs(offset)
+                    ' The position follows a 4-byte field at the start of the record.
+                    mys.Seek(offset + 4, SeekOrigin.Begin)
 
-                ' Only records of format 32 are rewritten. Other records still use up their index
-                ' in Vectors.
-                If format = 32 Then
+                    ' Only records of format 32 are rewritten. Other records still use up their index
+                    ' in Vectors.
+                    If format = 32 Then
+
+                        Dim Longli As List(Of String) = New List(Of String)
+                        Dim Sy As String = Vectors(Vectors.GetKey(i))
+                        Longli = Stringtolist(Sy)
+                        Dim pos_x As Single = Longli(0)
+                        Dim pos_y As Single = Longli(1)
+                        Dim pos_z As Single = Longli(2)
+
+                        Dim Bx As Byte() = BitConverter.GetBytes(pos_x)
+                        ReverseBytes(Bx)
+                        Dim By As Byte() = BitConverter.GetBytes(pos_y)
+                        ReverseBytes(By)
+                        Dim Bz As Byte() = BitConverter.GetBytes(pos_z)
+                        ReverseBytes(Bz)
+
+                        vw.Write(Bx)
+                        vw.Write(By)
+                        vw.Write(Bz)
+
+
+                    End If
+
+                Next
+
+            End If
+
+            If crowd = True Then
+
+
+                Dim uu_i32 As Integer
+                Dim u_length As Integer
+                Dim nbI32 As Integer
+
+                Dim p_2 As Single
+                Dim p_3 As Integer
+                Dim p_4 As Integer
+                Dim p_5 As Integer
+
+                Dim p_6 As Single
+                Dim p_7 As Single
+                Dim p_8 As Single
+
+
+                ' The header at offset 4 holds two 16-bit values. The second one is the record count.
+                mys.Seek(4, SeekOrigin.Begin)
+                uu_i32 = vr.ReadInt16
+                nbI32 = vr.ReadInt16
+
+
+                ' Each record is 42 bytes: a 16-bit value, the 12-byte position that is overwritten,
+                ' then one float, three Int32 and three floats that are read only to step past them.
+                For i As Integer = 0 To nbI32 - 1
+
+                    u_length = vr.ReadInt16
+
 
                     Dim Longli As List(Of String) = New List(Of String)
                     Dim Sy As String = Vectors(Vectors.GetKey(i))
                     Longli = Stringtolist(Sy)
+
                     Dim pos_x As Single = Longli(0)
                     Dim pos_y As Single = Longli(1)
                     Dim pos_z As Single = Longli(2)
 
-                    Dim Bx As Byte() = BitConverter.GetBytes(pos_x)
-                    ReverseBytes(Bx)
-                    Dim By As Byte() = BitConverter.GetBytes(pos_y)
-                    ReverseBytes(By)
-                    Dim Bz As Byte() = BitConverter.GetBytes(pos_z)
-                    ReverseBytes(Bz)
+                    vw.Write(pos_x)
+                    vw.Write(pos_y)
+                    vw.Write(pos_z)
 
-                    vw.Write(Bx)
-                    vw.Write(By)
-                    vw.Write(Bz)
+                    p_2 = vr.ReadSingle
 
+                    p_3 = vr.ReadInt32
+                    p_4 = vr.ReadInt32
+                    p_5 = vr.ReadInt32
 
-                End If
+                    p_6 = vr.ReadSingle
+                    p_7 = vr.ReadSingle
+                    p_8 = vr.ReadSingle
 
-            Next
+                Next
 
-        End If
-
-        If crowd = True Then
-
-
-            Dim uu_i32 As Integer
-            Dim u_length As Integer
-            Dim nbI32 As Integer
-
-            Dim p_2 As Single
-            Dim p_3 As Integer
-            Dim p_4 As Integer
-            Dim p_5 As Integer
-
-            Dim p_6 As Single
-            Dim p_7 As Single
-            Dim p_8 As Single
-
-
-            ' The header at offset 4 holds two 16-bit values. The second one is the record count.
-            mys.Seek(4, SeekOrigin.Begin)
-            uu_i32 = vr.ReadInt16
-            nbI32 = vr.ReadInt16
-
-
-            ' Each record is 42 bytes: a 16-bit value, the 12-byte position that is overwritten,
-            ' then one float, three Int32 and three floats that are read only to step past them.
-            For i As Integer = 0 To nbI32 - 1
-
-                u_length = vr.ReadInt16
-
-
-                Dim Longli As List(Of String) = New List(Of String)
-                Dim Sy As String = Vectors(Vectors.GetKey(i))
-                Longli = Stringtolist(Sy)
-
-                Dim pos_x As Single = Longli(0)
-                Dim pos_y As Single = Longli(1)
-                Dim pos_z As Single = Longli(2)
-
-                vw.Write(pos_x)
-                vw.Write(pos_y)
-                vw.Write(pos_z)
-
-                p_2 = vr.ReadSingle
-
-                p_3 = vr.ReadInt32
-                p_4 = vr.ReadInt32
-                p_5 = vr.ReadInt32
-
-                p_6 = vr.ReadSingle
-                p_7 = vr.ReadSingle
-                p_8 = vr.ReadSingle
-
-            Next
-
-        End If
-
-        vr.Close()
-        vw.Close()
-        mys.Close()
+            End If
+        Finally
+            vr.Close()
+            vw.Close()
+            mys.Close()
+        End Try
 
     End Sub
 

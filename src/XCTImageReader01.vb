@@ -216,149 +216,151 @@ Module lireDxt5
         Dim str As New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim BinRead As New BinaryReader(str)
 
-        If dt5 = True Then
-            DdsHeader = &H40400500
-            DdsHeader1 = &H10201
-            DdsHeader2 = &H20002
-            DdsHeader3 = &H3000100
-            DdsHeader4 = &H80000
-            DdsHeader5 = &H80000000
-            DdsHeader6 = &H400
-            DdsHeader7 = 0
-        End If
-        If dt1 = True Then
-            DdsHeader = &H40A00200
-            DdsHeader1 = &H10001
-            DdsHeader2 = &H20002
-            DdsHeader3 = &H3000100
-            DdsHeader4 = &H40000
-            DdsHeader5 = &H80000000
-            DdsHeader6 = &H200
-            DdsHeader7 = 0
-        End If
-        If dt5256 = True Then
-            DdsHeader = &H40500100
-            DdsHeader1 = &H10201
-            DdsHeader2 = &H10001
-            DdsHeader3 = &H3000100
-            DdsHeader4 = &H40000
-            DdsHeader5 = &H40000000
-            DdsHeader6 = &H100
-            DdsHeader7 = 0
-        End If
-        If dt1256 = True Then
-            DdsHeader = &H40A80000
-            DdsHeader1 = &H10001
-            DdsHeader2 = &H10001
-            DdsHeader3 = &H3000100
-            DdsHeader4 = &H20000
-            DdsHeader5 = &H40000000
-            DdsHeader6 = &H800000
-            DdsHeader7 = 0
-        End If
+        Try
+            If dt5 = True Then
+                DdsHeader = &H40400500
+                DdsHeader1 = &H10201
+                DdsHeader2 = &H20002
+                DdsHeader3 = &H3000100
+                DdsHeader4 = &H80000
+                DdsHeader5 = &H80000000
+                DdsHeader6 = &H400
+                DdsHeader7 = 0
+            End If
+            If dt1 = True Then
+                DdsHeader = &H40A00200
+                DdsHeader1 = &H10001
+                DdsHeader2 = &H20002
+                DdsHeader3 = &H3000100
+                DdsHeader4 = &H40000
+                DdsHeader5 = &H80000000
+                DdsHeader6 = &H200
+                DdsHeader7 = 0
+            End If
+            If dt5256 = True Then
+                DdsHeader = &H40500100
+                DdsHeader1 = &H10201
+                DdsHeader2 = &H10001
+                DdsHeader3 = &H3000100
+                DdsHeader4 = &H40000
+                DdsHeader5 = &H40000000
+                DdsHeader6 = &H100
+                DdsHeader7 = 0
+            End If
+            If dt1256 = True Then
+                DdsHeader = &H40A80000
+                DdsHeader1 = &H10001
+                DdsHeader2 = &H10001
+                DdsHeader3 = &H3000100
+                DdsHeader4 = &H20000
+                DdsHeader5 = &H40000000
+                DdsHeader6 = &H800000
+                DdsHeader7 = 0
+            End If
 
-        bw.Write(DdsHeader)
-        bw.Write(DdsHeader1)
-        bw.Write(DdsHeader2)
-        bw.Write(DdsHeader3)
-        bw.Write(DdsHeader4)
-        bw.Write(DdsHeader5)
-        bw.Write(DdsHeader6)
-        bw.Write(DdsHeader7)
+            bw.Write(DdsHeader)
+            bw.Write(DdsHeader1)
+            bw.Write(DdsHeader2)
+            bw.Write(DdsHeader3)
+            bw.Write(DdsHeader4)
+            bw.Write(DdsHeader5)
+            bw.Write(DdsHeader6)
+            bw.Write(DdsHeader7)
 
-        ' Each smaller level is a quarter of the one before. Example: Ddslength1 65536 gives
-        ' levels of 65536, 16384 and 4096 bytes. "/" divides as Double, and storing into Integer
-        ' rounds, which is exact when Ddslength1 divides by 16.
-        Dim mipmap1 As Integer = Ddslength1 / 4
-        Dim mipmap2 As Integer = (mipmap1 / 4)
-        ' Pixel data starts after the 4-byte file code and the header, whose size is stored at
-        ' byte 4.
-        str.Seek(DdsheaderLength + 4, SeekOrigin.Begin)
-        Dim i As Integer
-        Dim ot1 As Integer
-        Dim ot2 As Integer
-        Dim ot3 As Integer
-        Dim EcArb1 As Integer
-        ' Whole words are copied unchanged, so the block data keeps the DDS file's byte order.
-        For i = 0 To (Ddslength1 / 4) - 1
-            ot1 = BinRead.ReadInt32()
-            bw.Write(ot1)
-        Next
+            ' Each smaller level is a quarter of the one before. Example: Ddslength1 65536 gives
+            ' levels of 65536, 16384 and 4096 bytes. "/" divides as Double, and storing into Integer
+            ' rounds, which is exact when Ddslength1 divides by 16.
+            Dim mipmap1 As Integer = Ddslength1 / 4
+            Dim mipmap2 As Integer = (mipmap1 / 4)
+            ' Pixel data starts after the 4-byte file code and the header, whose size is stored at
+            ' byte 4.
+            str.Seek(DdsheaderLength + 4, SeekOrigin.Begin)
+            Dim i As Integer
+            Dim ot1 As Integer
+            Dim ot2 As Integer
+            Dim ot3 As Integer
+            Dim EcArb1 As Integer
+            ' Whole words are copied unchanged, so the block data keeps the DDS file's byte order.
+            For i = 0 To (Ddslength1 / 4) - 1
+                ot1 = BinRead.ReadInt32()
+                bw.Write(ot1)
+            Next
 
-        ' After each of the first two levels comes a 16-byte record of three words and a zero,
-        ' chosen by the format flag.
-        If dt5 = True Then
-            EcArb1 = &H40000
-            ot2 = &H40000000
-            ot3 = &H100
-        End If
-        If dt1 = True Then
-            EcArb1 = &H20000
-            ot2 = &H40000000
-            ot3 = &H800000
-        End If
-        If dt5256 = True Then
-            EcArb1 = &H20000
-            ot2 = &H20000000
-            ot3 = &H400000
-        End If
-        If dt1256 = True Then
-            EcArb1 = &H10000
-            ot2 = &H20000000
-            ot3 = &H200000
-        End If
+            ' After each of the first two levels comes a 16-byte record of three words and a zero,
+            ' chosen by the format flag.
+            If dt5 = True Then
+                EcArb1 = &H40000
+                ot2 = &H40000000
+                ot3 = &H100
+            End If
+            If dt1 = True Then
+                EcArb1 = &H20000
+                ot2 = &H40000000
+                ot3 = &H800000
+            End If
+            If dt5256 = True Then
+                EcArb1 = &H20000
+                ot2 = &H20000000
+                ot3 = &H400000
+            End If
+            If dt1256 = True Then
+                EcArb1 = &H10000
+                ot2 = &H20000000
+                ot3 = &H200000
+            End If
 
-        bw.Write(EcArb1)
-        bw.Write(ot2)
-        bw.Write(ot3)
-        bw.Write(DdsHeader7)
+            bw.Write(EcArb1)
+            bw.Write(ot2)
+            bw.Write(ot3)
+            bw.Write(DdsHeader7)
 
-        Dim ny1 As Integer
-        Dim ny2 As Integer
-        Dim ny3 As Integer
-        Dim ny4 As Integer
+            Dim ny1 As Integer
+            Dim ny2 As Integer
+            Dim ny3 As Integer
+            Dim ny4 As Integer
 
-        For i = 0 To (mipmap1 / 4) - 1
-            ny1 = BinRead.ReadInt32()
-            bw.Write(ny1)
-        Next
-        If dt5 = True Then
-            ny2 = &H20000
-            ny3 = &H20000000
-            ny4 = &H400000
-        End If
-        If dt1 = True Then
-            ny2 = &H10000
-            ny3 = &H20000000
-            ny4 = &H200000
-        End If
-        If dt5256 = True Then
-            ny2 = &H10000
-            ny3 = &H10000000
-            ny4 = &H100000
-        End If
-        If dt1256 = True Then
-            ny2 = &H80000000
-            ny3 = &H10000000
-            ny4 = &H80000
-        End If
+            For i = 0 To (mipmap1 / 4) - 1
+                ny1 = BinRead.ReadInt32()
+                bw.Write(ny1)
+            Next
+            If dt5 = True Then
+                ny2 = &H20000
+                ny3 = &H20000000
+                ny4 = &H400000
+            End If
+            If dt1 = True Then
+                ny2 = &H10000
+                ny3 = &H20000000
+                ny4 = &H200000
+            End If
+            If dt5256 = True Then
+                ny2 = &H10000
+                ny3 = &H10000000
+                ny4 = &H100000
+            End If
+            If dt1256 = True Then
+                ny2 = &H80000000
+                ny3 = &H10000000
+                ny4 = &H80000
+            End If
 
-        bw.Write(ny2)
-        bw.Write(ny3)
-        bw.Write(ny4)
-        bw.Write(DdsHeader7)
+            bw.Write(ny2)
+            bw.Write(ny3)
+            bw.Write(ny4)
+            bw.Write(DdsHeader7)
 
 
-        For i = 0 To (mipmap2 / 4) - 1
-            ot1 = BinRead.ReadInt32()
-            bw.Write(ot1)
+            For i = 0 To (mipmap2 / 4) - 1
+                ot1 = BinRead.ReadInt32()
+                bw.Write(ot1)
 
-        Next
-
-        BinRead.Close()
-        bw.Close()
-        fs.Close()
-        str.Close()
+            Next
+        Finally
+            BinRead.Close()
+            bw.Close()
+            fs.Close()
+            str.Close()
+        End Try
 
     End Sub
 
@@ -796,9 +798,10 @@ Public Class LoadCollision
             pathVerts = New Drawing2D.GraphicsPath()
             pathVerts.AddLines(pts)
             pathVerts.CloseFigure()
-            gra.DrawPath(New Pen(Color.LightBlue), pathVerts)
+            gra.DrawPath(Pens.LightBlue, pathVerts)
             pathVerts.Dispose()
         Next
+        gra.Dispose()
     End Sub
     Public Sub LoadCollisioGeometry(ByVal rb1 As Boolean, ByVal rb2 As Boolean, ByVal rb3 As Boolean, ByRef pt As List(Of PointF), ByVal p As Bitmap, ByVal h As Integer, ByVal w As Integer, ByVal t1 As Single)
         Dim gra As Graphics = Graphics.FromImage(p)
@@ -827,9 +830,10 @@ Public Class LoadCollision
             pathVerts = New Drawing2D.GraphicsPath()
             pathVerts.AddLines(pts)
             pathVerts.CloseFigure()
-            gra.DrawPath(New Pen(Color.LightBlue), pathVerts)
+            gra.DrawPath(Pens.LightBlue, pathVerts)
             pathVerts.Dispose()
         Next
+        gra.Dispose()
 
     End Sub
 End Class

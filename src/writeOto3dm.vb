@@ -24,10 +24,13 @@ Module writeOto3dm
         my_tpName = text
         my_texture = text + ".bmp"
         Dim fp As OnFileHandle = OnUtil.OpenFile(filename, "wb")
-        ' Write the mesh
-        rc = WriteMesh(fp, version)
-        ' Close the file
-        OnUtil.CloseFile(fp)
+        Try
+            ' Write the mesh
+            rc = WriteMesh(fp, version)
+        Finally
+            ' Close the file
+            OnUtil.CloseFile(fp)
+        End Try
 
         ' The file is closed whether or not writing succeeded. The outcome is reported only
         ' through the message box.
