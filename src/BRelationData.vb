@@ -8,7 +8,7 @@ Module BRelationData
     Public Sub AnalyseRelDataFile(ByVal Adres As String)
         BRelationDataPart.Clear()
         BRelationOffsetPart.Clear()
-        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim oBinaryreader As New IO.BinaryReader(myFile)
         Try
             Dim IdBRelData, typeCode, CodeVersionFlag, Nombre, PosId, IdTarget As Integer

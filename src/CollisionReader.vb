@@ -10,7 +10,7 @@ Module CollisionReader
         my_Collx.Clear()
         my_Colly.Clear()
         my_Collz.Clear()
-        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite)
+        Dim myFile As New System.IO.FileStream(Adres, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         Dim oBinaryreader As New IO.BinaryReader(myFile)
         Try
             myFile.Seek(Off, System.IO.SeekOrigin.Begin)

@@ -582,6 +582,7 @@ Partial Public Class Form1
         'import d'un texture dxt1 512 x 512
         Dim size As Integer
         Dim ind As Integer
+        Dim picked As Boolean
         If TSSLabel16.Text <> "" Then
             Try
 
@@ -591,6 +592,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb08.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             ' Only a DXT1 header with both dimensions exactly 512 is imported;
                             ' anything else is skipped silently.
@@ -607,6 +609,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb09.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
 
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             If lireDxt5.IsDXT1 And lireDxt5.Ddsheaderw = 512 And lireDxt5.Ddsheaderh = 512 Then
@@ -618,7 +621,8 @@ Partial Public Class Form1
 
                     End If
                 End If
-                Rechargerlefichier(TSSLabel16.Text)
+                ' Not when the dialog was cancelled.
+                If picked Then Rechargerlefichier(TSSLabel16.Text)
             Catch ex As Exception
                 MsgBox("Error texture Dxt1 512x512" + vbCrLf + ex.Message)
             End Try
@@ -634,6 +638,7 @@ Partial Public Class Form1
         'import d'un texture dxt5 256x256
         Dim size As Integer
         Dim ind As Integer
+        Dim picked As Boolean
         If TSSLabel16.Text <> "" Then
             Try
 
@@ -643,6 +648,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb08.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             ' Both dimensions must be exactly 256 here; a 512 file is skipped.
                             If lireDxt5.IsDXT5 And lireDxt5.Ddsheaderw = 256 And lireDxt5.Ddsheaderh = 256 Then
@@ -660,6 +666,7 @@ Partial Public Class Form1
                         ind = Rw4Xb2Reader.BTextures.GetKey(Ps_Txb09.Text)
                         size = Rw4Xb2Reader.BTextures(ind)
                         If OpenDxt5.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            picked = True
 
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             If lireDxt5.IsDXT5 And lireDxt5.Ddsheaderw = 256 And lireDxt5.Ddsheaderh = 256 Then
@@ -671,7 +678,8 @@ Partial Public Class Form1
                         End If
                     End If
                 End If
-                Rechargerlefichier(TSSLabel16.Text)
+                ' Not when the dialog was cancelled.
+                If picked Then Rechargerlefichier(TSSLabel16.Text)
             Catch ex As Exception
                 MsgBox("Error texture Dxt5 256x256" + vbCrLf + ex.Message)
             End Try

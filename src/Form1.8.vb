@@ -15,6 +15,7 @@ Partial Public Class Form1
     ''' other file is silently ignored.
     ''' </summary>
     Private Sub Bnt_ImportDxt1256_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bnt_ImportDxt1256.Click
+        Dim picked As Boolean
         If TSSLabel16.Text <> "" Then
             Try
 
@@ -28,6 +29,7 @@ Partial Public Class Form1
                         Dim brel As Integer = Rw4Xb2Reader.BTextures.GetKey(CInt(Ps_Txb08.Text))
                         Dim brup As Integer = Rw4Xb2Reader.BTextures(brel)
                         If OpenDxt5.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                            picked = True
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             If lireDxt5.IsDXT1 = True And lireDxt5.Ddsheaderw = 256 And lireDxt5.Ddsheaderh = 256 Then
                                 ' The DDS is rewritten before ImportRxT reads it, so this call
@@ -44,6 +46,7 @@ Partial Public Class Form1
                         Dim brel As Integer = Rw4Xb2Reader.BTextures.GetKey(CInt(Ps_Txb09.Text))
                         Dim brup As Integer = Rw4Xb2Reader.BTextures(brel)
                         If OpenDxt5.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                            picked = True
                             lireDxt5.VerifDDS(OpenDxt5.FileName)
                             If lireDxt5.IsDXT1 = True And lireDxt5.Ddsheaderw = 256 And lireDxt5.Ddsheaderh = 256 Then
                                 lireDxt5.EcrireDdsSxt5(OpenDxt5.FileName, False, False, False, True)
@@ -52,9 +55,9 @@ Partial Public Class Form1
                         End If
                     End If
                 End If
-                ' Runs whether or not a texture was written, including when the dialog was
-                ' cancelled, so the view always reflects the file on disk.
-                Rechargerlefichier(CInt(TSSLabel16.Text))
+                ' Runs whether or not a texture was written, but not when the dialog was cancelled,
+                ' so the view always reflects the file on disk.
+                If picked Then Rechargerlefichier(CInt(TSSLabel16.Text))
 
             Catch Ex As Exception
                 MsgBox("Error texture Dxt1 256x256" & vbCrLf & Ex.Message)

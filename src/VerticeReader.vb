@@ -150,7 +150,7 @@ Public Class VerticeReader
 	''' version reads nothing.
 	''' </summary>
 	Public Sub InitTabV(Adres As String,Vfset As Integer,version as Integer)
-		Dim VFile As New FileStream(Adres,FileMode.Open,FileAccess.ReadWrite,FileShare.ReadWrite)
+		Dim VFile As New FileStream(Adres,FileMode.Open,FileAccess.Read,FileShare.ReadWrite)
 		Dim VReader As New BinaryReader(VFile)		
 		Try
 			VFile.Seek(Vfset,SeekOrigin.Begin)

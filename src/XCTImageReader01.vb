@@ -42,7 +42,7 @@ Public Class IndiceReader
     ''' below adds nothing.
     ''' </summary>
     Public Sub InitTab(Adres As String, offset As Integer)
-        Dim str As New FileStream(Adres, System.IO.FileMode.Open, System.IO.FileAccess.ReadWrite, System.IO.FileShare.ReadWrite)
+        Dim str As New FileStream(Adres, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
         Dim BinRead As New BinaryReader(str)
 
         str.Seek(CLng(offset), SeekOrigin.Begin)
