@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 11 to 13: a crowd file opened, its seats viewed, moved and saved, and the seat values of
+''' A crowd file opened, its seats viewed, moved and saved, and the seat values of
 ''' the Crowd tab written. Seats are viewed from the top (Rb1: a seat is the point x, z).
 ''' </summary>
 Public Class CrowdTests

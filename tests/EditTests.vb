@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 6 to 10 and 27: the point-editing modes of the Tools menu on the stadium of View.Stadium
+''' The point-editing modes of the Tools menu on the stadium of View.Stadium
 ''' (Top view: a projected point is x, z), and the save prompt writing the moved points.
 ''' A plain right-drag is used to select: the Ctrl (add) and Alt (remove) drags, and the Alt+left
 ''' drag that moves points, read Control.ModifierKeys, which a test cannot set.

@@ -1,7 +1,7 @@
 Imports System.Xml
 
 ''' <summary>
-''' Jobs 14 and 15: a glares file (.lnx) opened, an entry's vCenter points viewed from the top (Rb1:
+''' A glares file (.lnx) opened, an entry's vCenter points viewed from the top (Rb1:
 ''' a point is x, z), moved and saved.
 ''' </summary>
 Public Class GlaresTests

@@ -91,7 +91,7 @@ Friend Module View
 End Module
 
 ''' <summary>
-''' Jobs 3 and 5: the stadium preview on Pnl1 and the parts sharing the selected part's textures.
+''' The stadium preview on Pnl1 and the parts sharing the selected part's textures.
 ''' </summary>
 Public Class PreviewTests
 

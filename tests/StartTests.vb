@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 1, 29 and 30: the window as it starts, Help > About and Help > Read me.
+''' The window as it starts, Help > About and Help > Read me.
 ''' </summary>
 Public Class StartTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 16 and 17: viewing a part's texture on the Textures tab, and importing a DDS texture into
+''' Viewing a part's texture on the Textures tab, and importing a DDS texture into
 ''' the container.
 ''' </summary>
 Public Class TextureTests
