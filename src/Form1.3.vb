@@ -1,5 +1,3 @@
-Imports OpenNURBS.NET
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

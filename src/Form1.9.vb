@@ -1,5 +1,3 @@
-Imports OpenNURBS.NET.ON
-
 Imports System.Runtime.InteropServices
 Imports System.IO
 Imports System.ComponentModel

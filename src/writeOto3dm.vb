@@ -1,4 +1,3 @@
-Imports System.Drawing.Imaging.ColorPalette
 Imports System.IO
 
 Imports RMA.OpenNURBS
@@ -153,7 +152,7 @@ Module writeOto3dm
 
         texture = New OnTexture()
         texture.m_filename = my_texture
-        mat.AddTexture(DirectCast(texture, IOnTexture))
+        mat.AddTexture(texture)
 
         mat.m_material_name = "material " + my_tpName
 
@@ -291,7 +290,7 @@ Module writeOto3dm
             Next
         End If
 
-        archive = New OnBinaryFile(DirectCast(IOn.archive_mode.write3dm, IOn.archive_mode), fp)
+        archive = New OnBinaryFile(IOn.archive_mode.write3dm, fp)
 
         ' Polish runs before validation and writing so the model's tables are made consistent
         ' first.

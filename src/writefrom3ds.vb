@@ -1,4 +1,3 @@
-Imports System.Drawing.Imaging.ColorPalette
 Imports System.IO
 
 Module Writefrom3ds
@@ -19,8 +18,6 @@ Module Writefrom3ds
         mysr.Seek(offVdep, SeekOrigin.Begin)
 
         vw.Close()
-        VR.Close()
-
         VR.Close()
 
     End Sub
