@@ -42,8 +42,7 @@ Module BDataString
 
             '//On lis maintenant le reste
             For Inc2 = 0 To (ListCharCount2 - 2)
-                Dim MString2 As StringBuilder
-                MString2 = New StringBuilder
+                Dim MString2 As New StringBuilder
 
                 ' A one-byte length caps these strings at 254 characters.
                 Dim SizeOfString2 As Integer = MBinaryReader.ReadByte

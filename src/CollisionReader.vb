@@ -108,9 +108,8 @@ Module CollisionReader
             ' vectList is read by index, three consecutive items per vertex, so it needs at least
             ' three items for every vertex in the file.
             For itrvert = 0 To NbVertices - 1
-                Dim MyVertArray As New List(Of String)
                 Dim Vertice As String = vectList.Item(vectList.GetKey(IteratorList))
-                MyVertArray = Stringtolist(Vertice)
+                Dim MyVertArray As List(Of String) = Stringtolist(Vertice)
                 ' The string-to-Single conversion follows the current culture's decimal separator.
                 Dim vx As Single = MyVertArray(0)
                 Dim vxb As Byte() = BitConverter.GetBytes(vx)
@@ -131,9 +130,8 @@ Module CollisionReader
                 IteratorList = IteratorList + 1
                 myFile.Seek(4, System.IO.SeekOrigin.Current)
 
-                Dim MyNormArray As New List(Of String)
                 Dim Normale As String = vectList.Item(vectList.GetKey(IteratorList))
-                MyNormArray = Stringtolist(Normale)
+                Dim MyNormArray As List(Of String) = Stringtolist(Normale)
                 Dim nx As Single = MyNormArray(0)
                 Dim nxb As Byte() = BitConverter.GetBytes(nx)
                 ReverseBytes(nxb)
@@ -149,9 +147,8 @@ Module CollisionReader
                 IteratorList = IteratorList + 1
                 myFile.Seek(4, System.IO.SeekOrigin.Current)
 
-                Dim Myv_tArray As New List(Of String)
                 Dim v_t As String = vectList.Item(vectList.GetKey(IteratorList))
-                Myv_tArray = Stringtolist(v_t)
+                Dim Myv_tArray As List(Of String) = Stringtolist(v_t)
                 Dim u As Single = Myv_tArray(0)
                 Dim ub As Byte() = BitConverter.GetBytes(u)
                 ReverseBytes(ub)

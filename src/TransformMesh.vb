@@ -1,6 +1,6 @@
 Imports RMA.OpenNURBS
 ''' <summary>
-''' Description of TransformMesh.
+''' The selected O part as the mesh it is imported as, in the TransO lists.
 ''' </summary>
 Module TransformMesh
 	Public TransO_x,TransO_y,TransO_z As New List(Of Single)
@@ -23,11 +23,7 @@ Module TransformMesh
 		TransO_tu.Clear
 		TransO_tv.Clear
 		
-		Dim delou As Boolean=False
-		Dim op As Boolean=True
-		
-		' Vertex index c below always equals i, so SetVertex and SetTextureCoord fill slots 0 to
-		' VerticeCount-1 in file order.
+		' SetVertex and SetTextureCoord fill slots 0 to VerticeCount-1 in file order.
 		Dim VerticeCount As Integer=PartOfile.Tb_x.Count
 		Dim TriangleCount As Integer=PartOfile.Ind01.Count/2
 		
@@ -42,24 +38,21 @@ Module TransformMesh
 		RotationCentre.z=0
 		' OnMesh arguments are face capacity, vertex capacity, vertex normals (off) and texture
 		' coordinates (on).
-		Dim nom As New OnMesh(TriangleCount,VerticeCount,delou,op)
-		Dim c As Integer=0		
+		Dim mesh As New OnMesh(TriangleCount,VerticeCount,False,True)
 		' Tb_tu and Tb_tv must have at least as many items as Tb_x, otherwise Item throws.
 		For i As Integer=0 To PartOfile.Tb_x.Count-1
 			Dim dM_X,dM_Y,dM_Z As Double
 			dM_X = PartOfile.Tb_x.Item(i)
 			dM_Y = PartOfile.Tb_y.Item(i)
 			dM_Z = PartOfile.Tb_z.Item(i)
-			nom.SetVertex(c,dM_X,dM_Y,dM_Z)
+			mesh.SetVertex(i,dM_X,dM_Y,dM_Z)
 			
 			Dim tu,tv As Double
 			tu = PartOfile.Tb_tu.Item(i)
 			tv = PartOfile.Tb_tv.Item(i)
-			nom.SetTextureCoord(c,tu,tv)
-			c+=1
+			mesh.SetTextureCoord(i,tu,tv)
 		Next
 		
-		Dim h As integer = 0
 		' Ind01, Ind02 and Ind03 are parallel lists; each index must name a vertex set in the loop
 		' above.
 		For l As integer = 0 To PartOfile.Ind01.Count-1
@@ -67,26 +60,24 @@ Module TransformMesh
 			d = PartOfile.Ind01.Item(l)
 			e = PartOfile.Ind02.Item(l)
 			f = PartOfile.Ind03.Item(l)
-			nom.SetTriangle(h,d,e,f)
-			h+=1
+			mesh.SetTriangle(l,d,e,f)
 		Next
 			
 			
 		' This is a quarter turn about the Y axis through the origin; a vertex at (1,0,0) moves to
 		' (0,0,-1), and after the 1.8 scale it ends at (0,0,-1.8).
-		nom.Rotate(CSng(Math.PI /2),RotationAxis,RotationCentre)
+		mesh.Rotate(CSng(Math.PI /2),RotationAxis,RotationCentre)
 		
-		nom.Scale(1.8F)
+		mesh.Scale(1.8F)
 		
 		
 		' This reverses the winding of every face, so the exported index order differs from the
 		' order read from the file.
-		nom.FlipFaceOrientation()
+		mesh.FlipFaceOrientation()
 			
 		'Read Mesh		
-		For i As Integer=0 To nom.VertexCount-1
-			Dim Pm As New On3fPoint
-			Pm = nom.m_V.Item(i)
+		For i As Integer=0 To mesh.VertexCount-1
+			Dim Pm As On3fPoint = mesh.m_V.Item(i)
 			Dim X,Y,Z As Single
 			X=Pm.X
 			Y=Pm.Y
@@ -99,9 +90,8 @@ Module TransformMesh
 			Dim u,v As Single
 			' Texture coordinates are copied only when the mesh has them, so TransO_tu can be
 			' shorter than TransO_x.
-			If nom.HasTextureCoordinates = True Then
-			Dim Pmt As New On2fPoint
-			Pmt = nom.m_T.Item(i)
+			If mesh.HasTextureCoordinates = True Then
+			Dim Pmt As On2fPoint = mesh.m_T.Item(i)
 			u=Pmt.x
 			v=Pmt.y
 			TransO_tu.Add(u)
@@ -110,10 +100,9 @@ Module TransformMesh
 			
 		Next
 			
-		For j As integer=0 To nom.m_F.Count-1
+		For j As integer=0 To mesh.m_F.Count-1
 			Dim Ind_01, Ind_02, Ind_03 As Integer
-			Dim ort As New ArrayOnMeshFace
-			Dim GdF As OnMeshFace = nom.m_F.Item(j)
+			Dim GdF As OnMeshFace = mesh.m_F.Item(j)
 			' Only the first three corners are read; for a triangle vi(3) repeats vi(2).
 			Ind_01=GdF.vi(0)
 			Ind_02=GdF.vi(1)

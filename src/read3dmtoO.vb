@@ -1,5 +1,4 @@
 Imports RMA.OpenNURBS
-Imports System.Drawing.Drawing2D
 
 Module read3dmtoO
     Dim model As New OnXModel
@@ -131,7 +130,6 @@ Module read3dmtoO
                     ' Face indices are local to each mesh, so they restart at zero for each mesh
                     ' on the layer.
                     For f_face = 0 To f - 1
-                        Dim face As OnMeshFace = msh.m_F(f_face)
                         Dim face1 As OnMeshFace = showlay.m_F(f_face)
 
                         If face1.IsTriangle Then
@@ -155,19 +153,15 @@ Module read3dmtoO
                         End If
                     Next
                     For i_vertex = 0 To vc - 1
-                        Dim v1 As New On2fPoint
-                        Dim vt1 As New On2fPoint
-                        Dim v3 As New On3fPoint
-                        Dim v3t As New On3fPoint
                         Dim vx, vy, vz, tu, tv As Single
-                        v3t = showlay.m_V(i_vertex)
+                        Dim v3t As On3fPoint = showlay.m_V(i_vertex)
                         ' Positions are listed after the rotation and scaled by 100. For example,
                         ' (0.5, -0.25, 1) becomes (-50, 25, 100).
                         vx = v3t.x * 100
                         vy = v3t.y * 100
                         vz = v3t.z * 100
                         If msh.HasTextureCoordinates Then
-                            vt1 = showlay.m_T(i_vertex)
+                            Dim vt1 As On2fPoint = showlay.m_T(i_vertex)
                             tu = vt1.x
                             tv = vt1.y
                             Form1.Lsb_3dm.Items.Add(String.Format("{0:F6}", vx) & " ; " & String.Format("{0:F6}", vy) & " ; " & String.Format("{0:F6}", vz) & " ; " & String.Format("{0:F6}", tu) & " ; " & String.Format("{0:F6}", tv))
