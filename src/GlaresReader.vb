@@ -19,11 +19,9 @@ Module GlaresReader
         Dim xmlDoc As XmlDocument = New XmlDocument
         xmlDoc.Load(Adress)
         mylist = xmlDoc.DocumentElement.GetElementsByTagName("particleEffect")
-        Dim docSetName As String = xmlDoc.DocumentElement.GetAttribute("particleEffect")
 
         For i As Integer = 0 To mylist.Count - 1
             Dim Bloc As XmlNode = mylist.Item(i)
-            Dim ind As String = Bloc.InnerXml
             If Bloc.HasChildNodes Then
                 my_GlareTrue = True
 
@@ -44,16 +42,11 @@ Module GlaresReader
         Dim xmlDoc As XmlDocument = New XmlDocument
         xmlDoc.Load(adr)
         mylist = xmlDoc.DocumentElement.GetElementsByTagName("particleEffect")
-        Dim docSetName As String = xmlDoc.DocumentElement.GetAttribute("particleEffect")
         For i As Integer = 0 To mylist.Count - 1
             Dim Bloc As XmlNode = mylist.Item(i)
-            Dim ind As String = Bloc.InnerXml
             If Bloc.HasChildNodes Then
-                Dim ind2 As Integer = Bloc.ChildNodes.Count
                 For Each Node As XmlNode In Bloc
-                    Dim nbk As String = Node.LocalName
-                    Dim nbk2 As String = Node.OuterXml
-                    my_GlarePart.Add(nbk)
+                    my_GlarePart.Add(Node.LocalName)
                 Next
             End If
         Next
@@ -67,43 +60,39 @@ Module GlaresReader
         Dim xmlDoc As XmlDocument = New XmlDocument
         xmlDoc.Load(adress)
         mylist = xmlDoc.DocumentElement.GetElementsByTagName("particleEffect")
-        Dim docSetName As String = xmlDoc.DocumentElement.GetAttribute("particleEffect")
 
         For i As Integer = 0 To mylist.Count - 1
             Dim Bloc As XmlNode = mylist.Item(i)
-            Dim ind2 As String = Bloc.InnerXml
             If Bloc.HasChildNodes Then
-                Dim ind3 As Integer = Bloc.ChildNodes.Count
                 ' XmlNodeList returns Nothing for an ind past the last child, so the next line
                 ' then throws NullReferenceException.
                 Dim Node As XmlNode = Bloc.ChildNodes(ind)
-                Dim nbk As String = Node.LocalName
-                Dim nbk2 As String = Node.OuterXml
+                Dim entryXml As String = Node.OuterXml
                 Dim exp As New Regex("<[^>]*>")
 
                 ' Each match is one tag. Only tags whose text contains vCenter are read, and each
                 ' brace group in such a tag adds one point. Example: vCenter="{1.5, -2, 3}" adds
                 ' 1.5, -2 and 3.
-                For Each m As Match In exp.Matches(nbk2)
+                For Each m As Match In exp.Matches(entryXml)
                     If (m.ToString.Contains("vCenter")) Then
-                        Dim exp3 As New Regex("{.*?}")
+                        Dim braces As New Regex("{.*?}")
 
-                        For Each mt5 As Match In exp3.Matches(m.ToString())
-                            Dim xFoo As String = Getstr(mt5.ToString())
-                            Dim ListXx As New List(Of String)
+                        For Each group As Match In braces.Matches(m.ToString())
+                            Dim groupText As String = Getstr(group.ToString())
+                            Dim components As New List(Of String)
 
 
                             Dim expX As New Regex("\s*[,]\s*")
-                            For Each s As String In expX.Split(xFoo)
-                                ListXx.Add(s)
+                            For Each s As String In expX.Split(groupText)
+                                components.Add(s)
                             Next
 
                             ' Invariant parsing reads the dot as the decimal separator in any
                             ' culture. A group with fewer than three components throws
                             ' ArgumentOutOfRangeException.
-                            my_Glarex.Add(Single.Parse(ListXx(0), System.Globalization.NumberFormatInfo.InvariantInfo))
-                            my_Glarey.Add(Single.Parse(ListXx(1), System.Globalization.NumberFormatInfo.InvariantInfo))
-                            my_Glarez.Add(Single.Parse(ListXx(2), System.Globalization.NumberFormatInfo.InvariantInfo))
+                            my_Glarex.Add(Single.Parse(components(0), System.Globalization.NumberFormatInfo.InvariantInfo))
+                            my_Glarey.Add(Single.Parse(components(1), System.Globalization.NumberFormatInfo.InvariantInfo))
+                            my_Glarez.Add(Single.Parse(components(2), System.Globalization.NumberFormatInfo.InvariantInfo))
 
 
                         Next
@@ -123,49 +112,44 @@ Module GlaresReader
         Dim xmlDoc As XmlDocument = New XmlDocument
         xmlDoc.Load(adress)
         mylist = xmlDoc.DocumentElement.GetElementsByTagName("particleEffect")
-        Dim docSetName As String = xmlDoc.DocumentElement.GetAttribute("particleEffect")
 
         For i As Integer = 0 To mylist.Count - 1
             Dim Bloc As XmlNode = mylist.Item(i)
 
-            Dim ind2 As String = Bloc.InnerXml
             If Bloc.HasChildNodes Then
-                Dim ind3 As Integer = Bloc.ChildNodes.Count
                 Dim Node As XmlNode = Bloc.ChildNodes(ind)
-                Dim nbk2 As String = Node.LocalName
                 ' The entry's own start tag is part of the text, as ReadPartGlares reads it.
-                Dim nbk3 As String = Node.OuterXml
-                Dim indption As Integer = 0
+                Dim entryXml As String = Node.OuterXml
+                Dim pointIndex As Integer = 0
                 Dim dec As Integer = 0
                 Dim exp As New Regex("<[^>]*>")
 
-                For Each m As Match In exp.Matches(nbk3)
+                For Each m As Match In exp.Matches(entryXml)
                     If (m.ToString.Contains("vCenter")) Then
-                        Dim exp3 As New Regex("{.*?}")
+                        Dim braces As New Regex("{.*?}")
 
-                        For Each mt5 As Match In exp3.Matches(m.ToString())
-                            Dim b As Integer = mt5.Index
-                            Dim c As Integer = mt5.Length
-                            Dim xstr6 As String = ReForm(list(indption))
+                        For Each group As Match In braces.Matches(m.ToString())
+                            Dim b As Integer = group.Index
+                            Dim c As Integer = group.Length
+                            Dim newGroup As String = ReForm(list(pointIndex))
                             Dim p As Integer = m.Index
-                            ' b is relative to the tag text and p to nbk3. Match positions refer
+                            ' b is relative to the tag text and p to entryXml. Match positions refer
                             ' to the unedited string, and dec holds the total length change from
                             ' earlier replacements, in this tag or before it. Example: if a group
                             ' of 10 characters is rewritten as 16, dec becomes 6, so a group at
                             ' original index 100 is edited at 106.
-                            nbk3 = nbk3.Remove(p + b + dec, c)
-                            nbk3 = nbk3.Insert(p + b + dec, xstr6)
+                            entryXml = entryXml.Remove(p + b + dec, c)
+                            entryXml = entryXml.Insert(p + b + dec, newGroup)
 
-                            Dim cd7 As Integer = xstr6.Length - c
-                            dec = dec + cd7
-                            indption += 1
+                            dec = dec + newGroup.Length - c
+                            pointIndex += 1
                         Next
                     End If
                 Next
                 Dim fic As New IO.FileInfo(adress)
                 Dim path As String = fic.DirectoryName
                 Dim edited As XmlDocumentFragment = xmlDoc.CreateDocumentFragment()
-                edited.InnerXml = nbk3
+                edited.InnerXml = entryXml
                 Bloc.ReplaceChild(edited, Node)
                 ' The document is saved beside the source file and then copied over it. A failed
                 ' copy is only reported, and the edited XML stays in glares_temp.inx.

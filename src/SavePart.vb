@@ -77,8 +77,8 @@ Module SavePart
                 fsorig.Seek(0, SeekOrigin.Begin)
 
                 Dim formatSelect As Int32 = br.ReadInt32
-                ' Holds numeroPart as written by saveToTrx; it is not used.
-                Dim version As Int32 = br.ReadInt32
+                ' numeroPart as written by saveToTrx; it is not used.
+                Dim numeroPart As Int32 = br.ReadInt32
 
                 ' Both temp files already exist here, so a format mismatch leaves them empty.
                 If formatSelect = format Then ' partie vertice 
