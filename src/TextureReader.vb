@@ -994,7 +994,7 @@ Module TextureReader
                     Dim at7 As String = bb
                     Dim at8 As String = ba
 
-                    Dim alphabytdy As String = CStr(at1) & CStr(at2) & CStr(at3) & CStr(at4) & CStr(at5) & CStr(at6) & CStr(at7) & CStr(at8)
+                    Dim alphabytdy As String = at1 & at2 & at3 & at4 & at5 & at6 & at7 & at8
 
                     ' A 4-bit value times 17 spans 0-255 exactly: 15 gives 255 and 8 gives 136.
                     atdy1 = CInt(tos(alphabytdy.Substring(0, 4)) * Alpha4byt)
@@ -1237,9 +1237,9 @@ Module TextureReader
     ''' </summary>
     Private Sub View4Bytes(ByVal pat As String, ByVal offs As Integer, ByVal alpha As Boolean)
 
-        Dim Alpha3 As Integer
-        Dim OCol5 As Integer
-        Dim con As Integer = 0
+        Dim Ogreen As Integer
+        Dim Ored As Integer
+        Dim Oblue As Integer = 0
         Dim Oalpha As Integer
 
         Dim myStream As System.IO.FileStream = New System.IO.FileStream(pat, System.IO.FileMode.Open, System.IO.FileAccess.Read)
@@ -1285,17 +1285,17 @@ Module TextureReader
 
                     'Récupération des fonds de fichiers(des couleurs) en mode 4 bytes
                     Oalpha = myR.ReadByte 'lit 1 bytes Alpha 0=invisible; 255=pleinement visible
-                    OCol5 = myR.ReadByte 'lit 1 bytes color RGB red
-                    Alpha3 = myR.ReadByte 'lit 1 bytes color RGB green
-                    con = myR.ReadByte 'lit 1 bytes color RGB blue
+                    Ored = myR.ReadByte 'lit 1 bytes color RGB red
+                    Ogreen = myR.ReadByte 'lit 1 bytes color RGB green
+                    Oblue = myR.ReadByte 'lit 1 bytes color RGB blue
 
 
                     ' alpha False forces 255, but the alpha byte is still read, keeping the four-byte
                     ' stride.
                     If alpha Then
-                        bmp.SetPixel(i, j, Color.FromArgb(Oalpha, OCol5, Alpha3, con))
+                        bmp.SetPixel(i, j, Color.FromArgb(Oalpha, Ored, Ogreen, Oblue))
                     Else
-                        bmp.SetPixel(i, j, Color.FromArgb(255, OCol5, Alpha3, con))
+                        bmp.SetPixel(i, j, Color.FromArgb(255, Ored, Ogreen, Oblue))
                     End If
                 Next
             Next

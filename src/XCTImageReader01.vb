@@ -208,9 +208,9 @@ Module lireDxt5
         Dim DdsHeader6 As Integer
         Dim DdsHeader7 As Integer
 
-        Dim m_strTextureFilter As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SW12\TextureDxT5.rtmp"
+        Dim texturePath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SW12\TextureDxT5.rtmp"
 
-        Dim fs As New FileStream(m_strTextureFilter, FileMode.Create)
+        Dim fs As New FileStream(texturePath, FileMode.Create)
         Dim bw As New BinaryWriter(fs)
 
         Dim str As New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
@@ -374,9 +374,9 @@ Module lireDxt5
     Public Sub ImportRxT(numeroPart As Integer, lePath As String, OffsetTexture As Integer, TextureLength As Integer, dt5 As Boolean, dt1 As Boolean, dt5256 As Boolean, dt1256 As Boolean)
         Dim POffset, Post, TextureLenghtOrigin, LaTailleRetranche As Integer
 
-        Dim m_strTextureFilter As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SW12\TextureDxT5.rtmp"
+        Dim texturePath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SW12\TextureDxT5.rtmp"
 
-        Dim Origin As New IO.FileInfo(m_strTextureFilter)
+        Dim Origin As New IO.FileInfo(texturePath)
 
         TextureLenghtOrigin = CInt(Origin.Length)
         LaTailleRetranche = TextureLenghtOrigin - TextureLength
@@ -387,7 +387,7 @@ Module lireDxt5
 
         Dim file2 As IO.FileInfo = New IO.FileInfo(lePath)
 
-        Dim str1 As New FileStream(m_strTextureFilter, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+        Dim str1 As New FileStream(texturePath, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
         Dim BinRead1 As New BinaryReader(str1)
         Dim BinWrite1 As New BinaryWriter(str1)
 
@@ -521,9 +521,9 @@ Module lireDxt5
 
             Post = CInt(ToBigEndian32(BinRead.ReadInt32()))
             If i = numeroPart Then
-                Dim recordOffset2 = BitConverter.GetBytes(TextureLenghtOrigin)
-                ReverseBytes(recordOffset2)
-                BinWrite.Write(recordOffset2)
+                Dim newLengthBytes = BitConverter.GetBytes(TextureLenghtOrigin)
+                ReverseBytes(newLengthBytes)
+                BinWrite.Write(newLengthBytes)
                 fs.Seek(4 * 2, SeekOrigin.Current)
 
 
