@@ -212,7 +212,7 @@ Module ImportationOPart
         ' Total growth of the file. Example: VMlen 128 plus a 64-byte index block replaced by 96
         ' bytes (VIlen 32) gives 160.
         Dim shiftnumV As Integer = (VMlen + VIlen)
-        Dim BiblEntries, Biblo, bibloff, newbiblo As Integer
+        Dim BiblEntries, Biblo As Integer
 
 
         ' The big-endian value at byte 8 grows by the total size change.
@@ -227,7 +227,7 @@ Module ImportationOPart
         FINALw.Write(Tab2)
         '            New InitialVertexOffset
         FINALr.Seek(48, SeekOrigin.Begin)
-        Dim numVskip1, numVskip2, numItobbe, viRdec As Integer
+        Dim numVskip1, numVskip2, numItobbe As Integer
         numVskip1 = (Rw4Xb2Reader.BTextures.Count() * 16)
         FINALr.Seek(numVskip1, SeekOrigin.Current)
         numVskip2 = (Rw4Xb2Reader.BTypeString.Count() * 16)
@@ -245,7 +245,7 @@ Module ImportationOPart
         FINALw.Write(Tab4)
 
         FINALr.Seek(8, SeekOrigin.Current)
-        Dim vbo, voo, vbn As Integer
+        Dim vbo, vbn As Integer
         ' Index blocks after the edited one move by VIlen only. Each pass reads at +4, rewrites
         ' the value, and steps 12 bytes to +4 of the next record.
         For vbo = 0 To numIndexes - 1

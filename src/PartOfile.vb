@@ -367,10 +367,10 @@ Module PartOfile
     ''' gives &amp;H102030.
     ''' </summary>
     Private Function ConvertColor(ByVal col As Integer) As Integer
-        Dim bufferArbre() As Byte = BitConverter.GetBytes(col)
-        Dim R As Integer = bufferArbre(0)
-        Dim G As Integer = bufferArbre(1)
-        Dim B As Integer = bufferArbre(2)
+        Dim bufferCouleur() As Byte = BitConverter.GetBytes(col)
+        Dim R As Integer = bufferCouleur(0)
+        Dim G As Integer = bufferCouleur(1)
+        Dim B As Integer = bufferCouleur(2)
         Dim nb As Integer = RGB(R, G, B)
         Return nb
     End Function

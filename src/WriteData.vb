@@ -1,4 +1,3 @@
-Imports System.Drawing.Imaging.ColorPalette
 Imports System.Text.RegularExpressions
 Imports System.IO
 
@@ -22,13 +21,11 @@ Module WriteData
 
             If dataline = True Then
 
-                Dim Longli As List(Of String) = New List(Of String)
-                Dim Longli1 As List(Of String) = New List(Of String)
 
                 ' Key 0 holds the minimum corner and key 1 the maximum corner. With fewer than two
                 ' entries, GetKey throws.
                 Dim Sy As String = Vectors(Vectors.GetKey(0))
-                Longli = Stringtolist(Sy)
+                Dim Longli As List(Of String) = Stringtolist(Sy)
 
                 ' The string is converted to Single with the current culture. A token that is not a
                 ' number throws InvalidCastException.
@@ -37,7 +34,7 @@ Module WriteData
                 Dim min_z As Single = Longli(2)
 
                 Dim mySy1 As String = Vectors(Vectors.GetKey(1))
-                Longli1 = Stringtolist(mySy1)
+                Dim Longli1 As List(Of String) = Stringtolist(mySy1)
 
                 Dim max_x As Single = Longli1(0)
                 Dim max_y As Single = Longli1(1)
@@ -89,9 +86,8 @@ Module WriteData
                     ' in Vectors.
                     If format = 32 Then
 
-                        Dim Longli As List(Of String) = New List(Of String)
                         Dim Sy As String = Vectors(Vectors.GetKey(i))
-                        Longli = Stringtolist(Sy)
+                        Dim Longli As List(Of String) = Stringtolist(Sy)
                         Dim pos_x As Single = Longli(0)
                         Dim pos_y As Single = Longli(1)
                         Dim pos_z As Single = Longli(2)
@@ -144,9 +140,8 @@ Module WriteData
                     u_length = vr.ReadInt16
 
 
-                    Dim Longli As List(Of String) = New List(Of String)
                     Dim Sy As String = Vectors(Vectors.GetKey(i))
-                    Longli = Stringtolist(Sy)
+                    Dim Longli As List(Of String) = Stringtolist(Sy)
 
                     Dim pos_x As Single = Longli(0)
                     Dim pos_y As Single = Longli(1)
@@ -191,9 +186,8 @@ Module WriteData
 
         For i As Integer = 0 To Vectors.Count - 1
 
-            Dim Longli As List(Of String) = New List(Of String)
             Dim Sy As String = Vectors(Vectors.GetKey(i))
-            Longli = Stringtolist(Sy)
+            Dim Longli As List(Of String) = Stringtolist(Sy)
 
             Dim pos_x As Single = Longli(0)
             Dim pos_y As Single = Longli(1)
@@ -289,16 +283,14 @@ Module WriteData
         Dim vr As BinaryReader = New BinaryReader(mys)
         Dim vw As BinaryWriter = New BinaryWriter(mys)
 
-        Dim Longli As List(Of String) = New List(Of String)
-        Dim Longli1 As List(Of String) = New List(Of String)
         Dim Sy As String = Vectors(Vectors.GetKey(0))
-        Longli = Stringtolist(Sy)
+        Dim Longli As List(Of String) = Stringtolist(Sy)
 
         min_x = Longli(0)
         min_y = Longli(1)
         min_z = Longli(2)
         Dim mySy1 As String = Vectors(Vectors.GetKey(1))
-        Longli1 = Stringtolist(mySy1)
+        Dim Longli1 As List(Of String) = Stringtolist(mySy1)
 
         max_x = Longli1(0)
         max_y = Longli1(1)

@@ -18,31 +18,20 @@ Module WriteVertices
         ''''''''''' entete Verteces
         Dim vBuffSize As Integer
         Dim vBuff() As Byte
-        Dim vSize As Integer
-        Dim vSig() As Byte
-        Dim VersionSig As Integer
-        Dim VersionSsig() As Byte
-        Dim EsType As Byte
         Dim Ate1 As Byte
         Dim Ate2 As Byte
-        Dim Ate3 As Byte
         Dim Index1 As Integer
-        Dim SlVb As Integer
-        Dim VbValue() As Byte
 
 
         ''''''''''''''''''''''''''' nouveaux codes
-        Dim zTexCrood() As Byte
+        Dim vFormat() As Byte
         Dim BuffFormat As Integer
 
         Dim vNumber As Integer
         Dim vNum() As Byte
         Dim sVertices As String
-        Dim sVertices1 As String
         Dim fsVertices As FileStream
-        Dim fsVert As FileStream
         Dim bwVertices As BinaryWriter
-        Dim bwVert As BinaryWriter
 
 
         ' FileMode.Create replaces an existing file. The SW12 folder must already exist, because
@@ -67,27 +56,24 @@ Module WriteVertices
         ReverseBytes(vBuff)
 
         BuffFormat = format
-        zTexCrood = System.BitConverter.GetBytes(BuffFormat)
-        ReverseBytes(zTexCrood)
+        vFormat = System.BitConverter.GetBytes(BuffFormat)
+        ReverseBytes(vFormat)
 
         Ate1 = &H0
         Ate2 = &H1
 
         bwVertices.Write(vBuff)
         bwVertices.Write(vNum)
-        bwVertices.Write(zTexCrood)
+        bwVertices.Write(vFormat)
         bwVertices.Write(Ate2)
         bwVertices.Write(Ate1)
         bwVertices.Write(Ate1)
         bwVertices.Write(Ate1)
 
-        Dim strdetail As String
-        Dim j As Integer
         Dim VectorX, VectorY, VectorZ As Single
         Dim Vertexcolorrvb As Integer
         Dim TextureX As Single
         Dim TextureY As Single
-        Dim zz As Integer
 
         Dim b() As Byte
         Dim c() As Byte
@@ -137,17 +123,13 @@ Module WriteVertices
 
         ''''''''''''''''''' Indices '''''''''''''''''
 
-        Dim strdetail2 As String
-        Dim Blah As String
 
-        Dim vNumberIndice As Integer
-        Dim vNumIndice() As Byte
         Dim sIndices As String
         Dim fsIndices As FileStream
         Dim bwIndices As BinaryWriter
 
-        sVertices1 = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Indicestemp.rtmp"
-        fsIndices = New FileStream(sVertices1, FileMode.Create)
+        sIndices = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SW12\Indicestemp.rtmp"
+        fsIndices = New FileStream(sIndices, FileMode.Create)
         bwIndices = New BinaryWriter(fsIndices)
         Try
             ' Indices are 16-bit, three per triangle. The 20 covers size, count, the eight single
@@ -235,7 +217,6 @@ Module WriteVertices
     Public Sub MakeRxb1mesh(ByVal format As Integer, ByRef prt As Integer)
 
 
-        Dim v, v11, v12, v13, v21, v22, v23, v31, v32, v33 As Single
 
 
         Dim ate1 As Byte = &H0
@@ -256,8 +237,8 @@ Module WriteVertices
 
 
         Dim vx1, vy1, vz1, tx1, ty1, tg1, th1 As Single
-        Dim vx21, vy21, vz21, tx21, ty21, tg21, th21 As Single
-        Dim vx31, vy31, vz31, tx31, ty31, tg31, th31 As Single
+        Dim vx21, vy21, vz21, tx21, tg21 As Single
+        Dim vx31, vy31 As Single
         Dim bwVert, bwInd As BinaryWriter
         Dim fsVert, fsInd As FileStream
         Dim sVert, sInd As String
@@ -406,7 +387,6 @@ Module WriteVertices
     ''' </summary>
     Public Sub MakeRxb1mesh28(ByVal format As Integer, ByRef prt As Integer)
 
-        Dim v, v11, v12, v13, v21, v22, v23, v31, v32, v33 As Single
 
 
         Dim ate1 As Byte = &H0
@@ -430,8 +410,8 @@ Module WriteVertices
         ate6s = &H80
 
         Dim vx1, vy1, vz1, tx1, ty1, tg1, th1 As Single
-        Dim vx21, vy21, vz21, tx21, ty21, tg21, th21 As Single
-        Dim vx31, vy31, vz31, tx31, ty31, tg31, th31 As Single
+        Dim vx21, vy21, vz21, tx21, tg21 As Single
+        Dim vx31, vy31 As Single
         Dim bwVert, bwInd As BinaryWriter
         Dim fsVert, fsInd As FileStream
         Dim sVert, sInd As String
