@@ -133,9 +133,9 @@ Partial Public Class Form1
 
             Dim index As Integer
             Dim i As Integer
-            Dim offset As Integer
+            Dim nbBytes As Integer
 
-            Dim offsetPart As Single
+            Dim pos_x As Single
             Dim ligtha As Single
             Dim lightb As Single
             Dim lightc As Single
@@ -145,20 +145,20 @@ Partial Public Class Form1
 
             For i = 0 To Rw4Xb2Reader.BIProjecteurs.Count - 1 Step 1
                 index = Rw4Xb2Reader.BIProjecteurs.GetKey(i)
-                offset = Rw4Xb2Reader.BIProjecteurs(index)
+                nbBytes = Rw4Xb2Reader.BIProjecteurs(index)
                 LightsData(i, 0) = i
                 ' Each light record is read from four bytes past its key offset. Only entries
                 ' whose stored value is 32 get their six big-endian floats read. The others keep
                 ' zeros in columns 1 to 6 from the ReDim.
                 fstr.Seek(index + 4, SeekOrigin.Begin)
-                If offset = 32 Then
-                    offsetPart = ToBigEndianSingle(binReader.ReadInt32)
+                If nbBytes = 32 Then
+                    pos_x = ToBigEndianSingle(binReader.ReadInt32)
                     ligtha = ToBigEndianSingle(binReader.ReadInt32)
                     lightb = ToBigEndianSingle(binReader.ReadInt32)
                     lightc = ToBigEndianSingle(binReader.ReadInt32)
                     rotax = ToBigEndianSingle(binReader.ReadInt32)
                     rotaby = ToBigEndianSingle(binReader.ReadInt32)
-                    LightsData(i, 1) = offsetPart
+                    LightsData(i, 1) = pos_x
                     LightsData(i, 2) = ligtha
                     LightsData(i, 3) = lightb
                     LightsData(i, 4) = lightc

@@ -188,8 +188,8 @@ Partial Public Class Form1
     Private Sub TVw1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TVw1.AfterSelect
         ' Level 0 is a group node and parts are its children. A part is located by its parent's
         ' index and its own index within that group.
-        Dim troB As Integer = TVw1.SelectedNode.Level
-        If troB > 0 Then
+        Dim nodeLevel As Integer = TVw1.SelectedNode.Level
+        If nodeLevel > 0 Then
             OTSSLtw2.Text = TVw1.SelectedNode.Index
             OTSSLtw1.Text = TVw1.SelectedNode.Parent.Index
             '-----------------------------------------Read geometry-------------------------------------------------------------------------------------------------
@@ -324,9 +324,9 @@ Partial Public Class Form1
                 WriteData.Writeempty(TSSLabel1.Text, CInt(TSSLabel9.Text), CInt(Ps_Txb04.Text))
             ElseIf CInt(Ps_Txb05.Text) = 28 Then
 
-                Dim mesh32 As Integer = CInt(Ps_Txb05.Text)
+                Dim mesh28 As Integer = CInt(Ps_Txb05.Text)
                 Dim rx3Enter As Integer = CInt(Ps_Txb04.Text)
-                WriteVertices.MakeRxb1mesh28(mesh32, rx3Enter)
+                WriteVertices.MakeRxb1mesh28(mesh28, rx3Enter)
 
                 Dim rxbnumbr As Integer = CInt(Ps_Txb04.Text) 'numb of rx3
                 Dim rxb1partnumber As Integer = CInt(Ps_Txb06.Text) 'numb of part in rx3
@@ -450,8 +450,7 @@ Partial Public Class Form1
                 Lsb_Crowd.Items.Clear()
             End If
 
-            Dim selectionRectdragging As New RectangleF
-            selectionRectdragging = SelectionRect
+            Dim selectionRectdragging As RectangleF = SelectionRect
             For currentpoint = 0 To PointsList.Count - 1
                 Dim ThisGrpPoint As PointF = PointsList(currentpoint)
                 ' Points are kept in model units. Each one is mapped to panel pixels with the

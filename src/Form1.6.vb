@@ -154,7 +154,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub getVertors(ByVal ToolNumber As Integer)
         Dim index, indexvertice As Integer
-        Dim vert As String
+        Dim namepart As String
         Dim Nline As Integer
 
         If (TSSLabel1.Text <> "") Then
@@ -241,8 +241,8 @@ Partial Public Class Form1
                     ' With nothing selected in Chk1, VectorsList stays empty.
                     If Chk1.SelectedIndex <> -1 Then
 
-                        vert = Chk1.SelectedItem
-                        lineViewed = GetNumber(vert)
+                        namepart = Chk1.SelectedItem
+                        lineViewed = GetNumber(namepart)
                         ' lineViewed is a position in both BIndices and BVertices, so both
                         ' lists must keep matching entries in the same order.
                         Nline = CInt(BIndices.GetKey(lineViewed))
@@ -441,11 +441,11 @@ Partial Public Class Form1
         If (PointSelectedList.Count > 0) Then
 
             For index As Integer = 0 To PointSelectedList.Count - 1
-                Dim GroupIndex As Integer = PointSelectedList.Keys(index)
-                Dim Leloute As PointF = PointsList.Item(GroupIndex)
+                Dim PointIndex As Integer = PointSelectedList.Keys(index)
+                Dim CurrentPoint As PointF = PointsList.Item(PointIndex)
                 ' Setting the value of an existing key leaves the key order unchanged, so
                 ' reading Keys(index) inside the loop stays valid.
-                PointSelectedList.Item(GroupIndex) = Leloute
+                PointSelectedList.Item(PointIndex) = CurrentPoint
             Next
         End If
 

@@ -14,8 +14,7 @@ Partial Public Class Form1
         If ViewPartToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde partie modif 
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save part", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save part", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         WriteData.WritePartModif(TSSLabel1.Text, VectorsList, Ps_Txb04.Text, Ps_Txb01.Text, Ps_Txb05.Text)
@@ -28,8 +27,7 @@ Partial Public Class Form1
         If MoveBoundingBoxGroupToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde BB modif 
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save group bounding box", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save group bounding box", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         Dim indGroup As Integer
@@ -51,8 +49,7 @@ Partial Public Class Form1
         If ViewCollisioGeometryToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde collision modif 
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save collisions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save collisions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         Dim g As Integer
@@ -70,8 +67,7 @@ Partial Public Class Form1
         If ViewRelDataLinesToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde boundingbox part
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save boundingbox part", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save boundingbox part", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         WriteData.WriteModif(TSSLabel1.Text, VectorsList, True, False, False, False, TSSLabel9.Text)
@@ -84,8 +80,7 @@ Partial Public Class Form1
         If ViewLigthSpotsToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde ligth modif 
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save positions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save positions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         WriteData.WriteModif(TSSLabel1.Text, VectorsList, False, True, False, False, Nothing)
@@ -98,8 +93,7 @@ Partial Public Class Form1
         If ViewCrowdsToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde crowd modif
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save crowd", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save crowd", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         ' Crowd edits go to the crowd file in TSSLabel17, not the model in
@@ -121,8 +115,7 @@ Partial Public Class Form1
         If ViewGlaresToolStripMenuItem.CheckState = CheckState.Checked Then
             'sauvegarde glares modif 
             If Modification = True Then
-                Dim Restor As New DialogResult
-                Restor = MessageBox.Show("Do you want save your modifications?", "Save glares", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save glares", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                 Select Case Restor
                     Case Is = Windows.Forms.DialogResult.Yes
                         ' Glares are written by the indices in TSSLabel11 and TSSLabel19 rather
@@ -165,8 +158,7 @@ Partial Public Class Form1
             If ViewCollisioGeometryToolStripMenuItem.CheckState = CheckState.Checked Then
                 'sauvegarde collision modif 
                 If Modification = True Then
-                    Dim Restor As New DialogResult
-                    Restor = MessageBox.Show("Do you want save your modifications?", "Save collisions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                    Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save collisions", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                     Select Case Restor
                         Case Is = Windows.Forms.DialogResult.Yes
                             Dim g As Integer
@@ -194,8 +186,7 @@ Partial Public Class Form1
             If MoveBoundingBoxGroupToolStripMenuItem.CheckState = CheckState.Checked Then
                 'sauvegarde BB modif 
                 If Modification = True Then
-                    Dim Restor As New DialogResult
-                    Restor = MessageBox.Show("Do you want save your modifications?", "Save group bounding box", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                    Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save group bounding box", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                     Select Case Restor
                         Case Is = Windows.Forms.DialogResult.Yes
                             Dim indGroup As Integer
@@ -219,8 +210,7 @@ Partial Public Class Form1
             If ViewGlaresToolStripMenuItem.CheckState = CheckState.Checked Then
                 'sauvegarde glares modif 
                 If Modification = True Then
-                    Dim Restor As New DialogResult
-                    Restor = MessageBox.Show("Do you want save your modifications?", "Save glares", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
+                    Dim Restor As DialogResult = MessageBox.Show("Do you want save your modifications?", "Save glares", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly, False)
                     Select Case Restor
                         Case Is = Windows.Forms.DialogResult.Yes
                             'ecriture glares    TSSLabel11.Text indice mirroir
