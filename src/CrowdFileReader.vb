@@ -183,7 +183,6 @@ Module CrowdFileReader
             Dim dword As Int16 = reader.ReadInt16
             crowd_length = reader.ReadUInt16
             Dim my_SeatHA As Int32
-            Dim my_orientation As Single
             Dim my_z As Single
             Dim my_y As Single
             Dim my_x As Single

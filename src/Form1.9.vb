@@ -673,7 +673,6 @@ Partial Public Class Form1
                 Dim colorValueR As Integer
                 Dim colorValueAB As Integer
                 Dim colorValueAG As Integer
-                Dim colorValueAR As Integer
                 Dim idx As Integer
                 For Each idx In PointSelectedList.Keys
                     idthetaHeight = crowd_SeatHA(idx) 'orientation and Height
@@ -762,7 +761,7 @@ Partial Public Class Form1
     Private Sub ReadMeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReadMeToolStripMenuItem.Click
         ' Windows reports code 2 when the file cannot be found and code 5 when access is denied.
         ' Other codes show no message, and other exception types are not caught here.
-        Const ERROR_BAD_FILE_TYPE As Integer = 2
+        Const ERROR_FILE_NOT_FOUND As Integer = 2
         Const ERROR_ACCESS_DENIED As Integer = 5 'Access denied 
         Try
             ' Alire.txt must sit next to the executable. Process.Start opens it with whatever
@@ -770,7 +769,7 @@ Partial Public Class Form1
             Dim tmp As String = Application.StartupPath & "\Alire.txt"
             Process.Start(tmp)
         Catch Win32ex As System.ComponentModel.Win32Exception
-            If Win32ex.NativeErrorCode = ERROR_BAD_FILE_TYPE Then
+            If Win32ex.NativeErrorCode = ERROR_FILE_NOT_FOUND Then
                 MsgBox(Win32ex.Message & ". Check the path.")
             ElseIf Win32ex.NativeErrorCode = ERROR_ACCESS_DENIED Then
                 MsgBox(Win32ex.Message & ". You do not have permission to open this file.")
