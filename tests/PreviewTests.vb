@@ -26,14 +26,13 @@ Friend Module View
         Return f
     End Function
 
-    ''' <summary>
-    ''' File > Open rx3 with no mode left on from another test, Top view, the view reset.
-    ''' </summary>
-    Public Sub Open(ByVal name As String)
+    ''' <summary>No mode left on from another test (its edits settled through the File menu), Top view.</summary>
+    Public Sub LeaveModes()
         Ui.Run(Sub()
                    Dim w As Form1 = Ui.Form
                    Ui.Click(w.FileToolStripMenuItem)
-                   For Each mode As ToolStripMenuItem In {w.ViewPartToolStripMenuItem, w.MoveBoundingBoxGroupToolStripMenuItem, w.ViewGlaresToolStripMenuItem, w.ViewoPartToolStripMenuItem}
+                   For Each mode As ToolStripMenuItem In {w.ViewPartToolStripMenuItem, w.MoveBoundingBoxGroupToolStripMenuItem, w.ViewGlaresToolStripMenuItem, w.ViewoPartToolStripMenuItem,
+                                                          w.ViewCollisioGeometryToolStripMenuItem, w.ViewRelDataLinesToolStripMenuItem, w.ViewLigthSpotsToolStripMenuItem, w.ViewCrowdsToolStripMenuItem}
                        If mode.Checked Then Ui.Click(mode)
                    Next
                    w.Bnt_Vpst.Checked = False
@@ -41,6 +40,11 @@ Friend Module View
                    w.CkBPselec.Checked = False
                    w.Rb1.Checked = True
                End Sub)
+    End Sub
+
+    ''' <summary>File > Open rx3 with no mode left on from another test, Top view, the view reset.</summary>
+    Public Sub Open(ByVal name As String)
+        LeaveModes()
         Ui.Files.Enqueue(Path.Combine(Ui.Work, name))
         Ui.Run(Sub() Ui.Click(Ui.Form.OpenRwxStaduim2012ToolStripMenuItem))
         Ui.Run(Sub() Ui.Click(Ui.Form.BtnRView))
