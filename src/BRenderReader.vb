@@ -45,7 +45,7 @@ Module BRenderReader
                     Dim MyChar As Char = Convert.ToChar(itemp)
                     StrBuildStrNom.Append(MyChar)
                 Loop While itemp <> 0
-                Dim Nom As Integer
+                Dim Valeur As Integer
                 Dim rNom As New System.Text.RegularExpressions.Regex("[\W]")
                 Dim mycodeNom As String = rNom.Replace(StrBuildStrNom.ToString, "")
                 MyStringBuilder.Append(mycodeNom)
@@ -53,8 +53,8 @@ Module BRenderReader
                 ' The value field is four bytes and only the fourth is kept, so values read here
                 ' range from 0 to 255.
                 myFile.Seek(3, System.IO.SeekOrigin.Current)
-                Nom = oBinaryreader.ReadByte
-                MyStringBuilder.Append(Nom.ToString)
+                Valeur = oBinaryreader.ReadByte
+                MyStringBuilder.Append(Valeur.ToString)
                 MyStringBuilder.Append(" ")
             Next
         End If
@@ -107,14 +107,14 @@ Module BRenderReader
                     Dim MyChar As Char = Convert.ToChar(itemp)
                     StrBuildStrNom.Append(MyChar)
                 Loop While itemp <> 0
-                Dim Nom As Integer
+                Dim Valeur As Integer
                 Dim rNom As New System.Text.RegularExpressions.Regex("[\W]")
                 Dim mycodeNom As String = rNom.Replace(StrBuildStrNom.ToString, "")
                 MyStringBuilder.Append(mycodeNom)
                 MyStringBuilder.Append(";")
                 myFile.Seek(3, System.IO.SeekOrigin.Current)
-                Nom = oBinaryreader.ReadByte
-                MyStringBuilder.Append(Nom.ToString)
+                Valeur = oBinaryreader.ReadByte
+                MyStringBuilder.Append(Valeur.ToString)
                 MyStringBuilder.Append(";")
             Next
         End If
@@ -156,14 +156,14 @@ Module BRenderReader
                         Dim MyChar As Char = Convert.ToChar(itemp)
                         StrBuildStrNom.Append(MyChar)
                     Loop While itemp <> 0
-                    Dim Nom As Integer
+                    Dim Valeur As Integer
                     Dim rNom As New System.Text.RegularExpressions.Regex("[\W]")
                     Dim mycodeNom As String = rNom.Replace(StrBuildStrNom.ToString, "")
                     MyStringBuilder.Append(mycodeNom)
                     MyStringBuilder.Append(";")
                     myFile.Seek(3, System.IO.SeekOrigin.Current)
-                    Nom = oBinaryreader.ReadByte
-                    MyStringBuilder.Append(Nom.ToString)
+                    Valeur = oBinaryreader.ReadByte
+                    MyStringBuilder.Append(Valeur.ToString)
                     MyStringBuilder.Append(";")
                 Next
                 Dim MyString As String = MyStringBuilder.ToString()

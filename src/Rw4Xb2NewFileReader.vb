@@ -80,8 +80,8 @@ Module Rw4Xb2NewFileReader
 
 
                 Dim Lebalb As Int32 'Lecture de la balise
-                Dim ContenuX As Int32
                 Dim LgBalisesX As Int32
+                Dim ContenuX As Int32
 
                 ' Runs nfNombreBalises - 2 times; with a count of 2 or less no entry is read.
                 For j As Int32 = 0 To (nfNombreBalises - 3) ' -3 car possibilité de 4
@@ -91,62 +91,62 @@ Module Rw4Xb2NewFileReader
 
                     Select Case Lebalb
                         Case -631239814
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ' The key is the first field after the tag and the value the second; the
                             ' same key twice under one tag throws ArgumentException.
-                            BnfTextures.Add(LgBalisesX, ContenuX)
+                            BnfTextures.Add(ContenuX, LgBalisesX)
 
                         Case -258768446
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfTypeString.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfTypeString.Add(ContenuX, LgBalisesX)
 
                         Case -1298228404
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfDataString.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfDataString.Add(ContenuX, LgBalisesX)
 
                         Case -193439744
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfIndices.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIndices.Add(ContenuX, LgBalisesX)
 
                         Case -1585817600
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfVertices.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfVertices.Add(ContenuX, LgBalisesX)
 
                         Case -2139583020
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfIUnknown.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIUnknown.Add(ContenuX, LgBalisesX)
 
                         Case -497231320
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfIProjecteurs.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfIProjecteurs.Add(ContenuX, LgBalisesX)
 
                         Case 355957241
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfCollisions.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfCollisions.Add(ContenuX, LgBalisesX)
 
                         Case 1490639623
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfRender.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfRender.Add(ContenuX, LgBalisesX)
 
                         Case -327146370
                             'obtenir la longueur  x
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfRelData.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfRelData.Add(ContenuX, LgBalisesX)
 
                         Case -721435891
-                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
                             ContenuX = ToBigEndian32(lebr.ReadInt32)
-                            BnfPartTechnique.Add(LgBalisesX, ContenuX)
+                            LgBalisesX = ToBigEndian32(lebr.ReadInt32)
+                            BnfPartTechnique.Add(ContenuX, LgBalisesX)
 
                         Case Else
                             MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)

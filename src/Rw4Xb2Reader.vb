@@ -78,8 +78,8 @@ Module Rw4Xb2Reader
 
 
                 Dim Lebalb As Int32 'Lecture de la balise
-                Dim Contenu As Int32
                 Dim LgBalises As Int32
+                Dim Contenu As Int32
 
                 ' Runs NombreBalises - 2 times; with a count of 2 or less no entry is read.
                 For j As Int32 = 0 To (NombreBalises - 3) ' -3 car possibilité de 4
@@ -89,62 +89,62 @@ Module Rw4Xb2Reader
 
                     Select Case Lebalb
                         Case -631239814
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             ' The key is the first field after the tag and the value the second; a
                             ' repeated key throws ArgumentException.
-                            BTextures.Add(LgBalises, Contenu)
+                            BTextures.Add(Contenu, LgBalises)
 
                         Case -258768446
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BTypeString.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BTypeString.Add(Contenu, LgBalises)
 
                         Case -1298228404
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BDataString.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BDataString.Add(Contenu, LgBalises)
 
                         Case -193439744
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BIndices.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BIndices.Add(Contenu, LgBalises)
 
                         Case -1585817600
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BVertices.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BVertices.Add(Contenu, LgBalises)
 
                         Case -2139583020
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BIUnknown.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BIUnknown.Add(Contenu, LgBalises)
 
                         Case -497231320
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BIProjecteurs.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BIProjecteurs.Add(Contenu, LgBalises)
 
                         Case 355957241
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BCollisions.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BCollisions.Add(Contenu, LgBalises)
 
                         Case 1490639623
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BRender.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BRender.Add(Contenu, LgBalises)
 
                         Case -327146370
                             'obtenir la longueur  x
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BRelData.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BRelData.Add(Contenu, LgBalises)
 
                         Case -721435891
-                            LgBalises = ToBigEndian32(lebr.ReadInt32)
                             Contenu = ToBigEndian32(lebr.ReadInt32)
-                            BPartTechnique.Add(LgBalises, Contenu)
+                            LgBalises = ToBigEndian32(lebr.ReadInt32)
+                            BPartTechnique.Add(Contenu, LgBalises)
                         Case Else
                             MessageBox.Show("Balise: " & Lebalb.ToString & " non référencée!" + Chr(13) + Chr(10) + "Don't use this container.", " No ref file", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                             ' Skips the key and value of the unknown entry so the next tag still
