@@ -100,12 +100,6 @@ Module SavePart
 
                 Else
                     MsgBox("Imcompatible format")
-                    br.Close()
-                    fsorig.Close()
-                    w.Close()
-                    windice.Close()
-                    fsind.Close()
-                    fs.Close()
                     Return False
                 End If
             Finally

@@ -282,8 +282,6 @@ Public Class VerticeReader
 								my_quad.Add(g)
 							next
 					End Select
-					VReader.Close()
-					VFile.Close()
 			Case 2012
 				VGlobalCount = ToBigEndian32(VReader.ReadInt32)
 				Vcount = ToBigEndian32(VReader.ReadInt32)
@@ -401,8 +399,6 @@ Public Class VerticeReader
 								my_quad.Add(g)
 							next
 				End Select
-				VReader.Close()
-				VFile.Close()
 			End Select
 		Finally
 			VReader.Close()
